@@ -1,6 +1,5 @@
 Imports System.IO
 Imports System.Text
-Imports System.Drawing
 
 Public Class clsDiagrammCreator
 #Region " Static Functions "
@@ -39,8 +38,8 @@ Public Class clsDiagrammCreator
             wfile.WriteLine("d = [" & myconst.TaskDurToString(projInfo) & "];")
             wfile.WriteLine("rr = [" & myconst.ResToString(projInfo) & "];")
             wfile.WriteLine("suc = [" & myconst.PostToString(projInfo) & "];")
-            wfile.WriteLine("headt = [" & myconst.PlanedToString(projInfo) & "];")
-            wfile.WriteLine("tailt = [" & myconst.PlanedToString(projInfo) & "];")
+            wfile.WriteLine("headt = [" & myconst.PlanedToString(projInfo).ToString() & "];")
+            wfile.WriteLine("tailt = [" & myconst.PlanedToString(projInfo).ToString() & "];")
 
             wfile.Close()
             dimCreator = Nothing

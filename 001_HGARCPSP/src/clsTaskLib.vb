@@ -294,7 +294,7 @@ Public Class clsTaskLib
             sFolder = ""
 
             Dim objJ30Opt As New clsJ30opt
-            Dim j30OptValue As Double() = Nothing
+            Dim j30OptValue As Single() = Nothing
 
             Dim duration_par As Single = 1
             Dim vars As Single()() = Nothing
@@ -1032,7 +1032,7 @@ Public Class clsTaskLib
             ' One semicolon-separated row per instance, appended to the shared result file, so the
             ' column order must stay fixed. TimeSpan dots become commas. optimumUB appears twice,
             ' and the empty field before bNoRes is part of the layout.
-            sMessage = sCode + ";" + k + ";" + duration_par.ToString + ";" + alpha.ToString + ";" + gamma.ToString + ";" + CInt(newProj.MPMTime).ToString + ";" + optimumUB.ToString + ";" + ProjectLength.ToString + ";" + String.Join("|", newProj.CriticalPath.ToArray) + ";" + countA.ToString + ";" + calcNeighbourhoodProc.ToString.Replace(".", ",") + ";" + calcMPM.ToString.Replace(".", ",") + ";" + calcHGARandom.ToString.Replace(".", ",") + ";" + calcHGAPeakCrossover.ToString.Replace(".", ",") + ";" + calcTime.ToString.Replace(".", ",") + ";" + CInt(listMutations.First.Value.Fitness).ToString + ";" + mutationOptSpan.ToString + ";" + projectOptSpan.ToString + ";" + CInt(listNeighbours.Last.Value.Fitness).ToString + ";" + optimumUB.ToString + ";;" + bNoRes.ToString + ";" + bToEndOfDay.ToString + ";" + myconst.PlanedToString(listMutations.First.Value)
+            sMessage = sCode + ";" + k + ";" + duration_par.ToString + ";" + alpha.ToString + ";" + gamma.ToString + ";" + CInt(newProj.MPMTime).ToString + ";" + optimumUB.ToString + ";" + ProjectLength.ToString + ";" + String.Join("|", newProj.CriticalPath.ToArray) + ";" + countA.ToString + ";" + calcNeighbourhoodProc.ToString.Replace(".", ",") + ";" + calcMPM.ToString.Replace(".", ",") + ";" + calcHGARandom.ToString.Replace(".", ",") + ";" + calcHGAPeakCrossover.ToString.Replace(".", ",") + ";" + calcTime.ToString.Replace(".", ",") + ";" + CInt(listMutations.First.Value.Fitness).ToString + ";" + mutationOptSpan.ToString + ";" + projectOptSpan.ToString + ";" + CInt(listNeighbours.Last.Value.Fitness).ToString + ";" + optimumUB.ToString + ";;" + bNoRes.ToString + ";" + bToEndOfDay.ToString + ";" + myconst.PlanedToString(listMutations.First.Value).ToString()
             sw.WriteLine(sMessage)
             If bMesure Then
                 Dim bWriteDia As Boolean = False
