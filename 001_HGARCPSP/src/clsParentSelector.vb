@@ -1,5 +1,12 @@
 Public Class clsParentSelector
     ''' <summary>
+    ''' The randomType in which RandNum is drawn from, as RandomNumber does when randomType is not 1.
+    ''' </summary>
+    Public Enum eRandomization
+        classical = 2
+    End Enum
+
+    ''' <summary>
     ''' With randomType 1 the result lies in min..max inclusive; otherwise Random.Next excludes max,
     ''' so the two modes give different ranges.
     ''' </summary>
