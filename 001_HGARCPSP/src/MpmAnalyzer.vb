@@ -4,7 +4,7 @@
 Public Class MpmAnalyzer
 
     Private ProjectCalculated As Boolean
-    Private ProjectLength As Integer
+    Friend ProjectLength As Integer
 
 
 #Region "MPM Zeiten ohne Ressourcen"

@@ -391,6 +391,7 @@ Public Class clsTaskLib
 
             'Begin: Change Graph
             objMPM.AnaylseTasks(myconst.CloneDictionary(Of Integer, clsTask)(dictTasks), dictTasks, 0, newProj)
+            ProjectLength = objMPM.ProjectLength
 
             newProj.TasksA = New List(Of clsTask)
             Dim bFirst As Integer = 1
@@ -1197,6 +1198,7 @@ Public Class clsTaskLib
                     ' 480 files gives 30000 × 476 ms, about 3 h 58 min.
                     Dim elTimeX As New TimeSpan(0, 0, 0, 0, Math.Round(Math.Round(runningAverageY / id2 * (max2 - id2), 0)))
                     Console.Write(sLib.Replace("*.sm", "") + "-" + maxSchedule.ToString + ":" + id2.ToString + "|" + max2.ToString + " | " + elTimeX.ToString + "                                     ")
+                    RaiseEvent Progress(id2, max2)
                 Catch ex As Exception
                     Console.Write(System.Environment.NewLine)
                     Console.ForegroundColor = ConsoleColor.Red
@@ -1208,9 +1210,9 @@ Public Class clsTaskLib
 
             Dim stddev As Double = Maths.StandardDeviation(datacollection)
 
-            ' The fifth element is the run start encoded as yyyyMMdd.HHmmss and parsed by CDbl
-            ' with the current culture.
-            Return New Double() {runAvgX / id2, stddev, runningAverageY / id2, runAvgZ / id2, CDbl(dStart.ToString("yyyyMMdd.HHmmss"))}
+            ' The fifth element is the run start as the whole number yyyyMMddHHmmss, which reads
+            ' the same in every culture.
+            Return New Double() {runAvgX / id2, stddev, runningAverageY / id2, runAvgZ / id2, CDbl(dStart.ToString("yyyyMMddHHmmss"))}
 
         Catch ex As Exception
             Throw
