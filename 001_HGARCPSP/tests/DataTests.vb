@@ -1,0 +1,93 @@
+Imports System.IO
+Imports Xunit
+
+''' <summary>
+''' Reading instances, the MPM analysis, and the rules the schedule search rests on.
+''' </summary>
+Public Class DataTests
+
+    <Fact>
+    Public Sub FileToDataSet_ReadsTheSmLayout_AndThrowsForAMissingFile()
+        Dim proj As clsProject = Nothing
+        Dim ts = New clsPSPLIB().FileToDataSet(Path.Combine(AppDir, "INPUT", "J30", "j301_1.sm"), proj, clsPSPLIB.eJType.Jobs30)
+
+        Assert.Equal(32, ts.raw.Rows.Count)
+        Assert.Equal("2,3,4,5,6,7,15,16", ts.raw.FindBykey(1).post)
+        Assert.Equal("", ts.raw.FindBykey(1).pre)
+        Dim job12 = ts.raw.FindBykey(12)
+        ' Predecessors are rebuilt from the successor lists of jobs 3 and 11.
+        Assert.Equal({"3,11", "13,25,30", "5", "R1@6;R2@2;R3@7;R4@4"}, {job12.pre, job12.post, job12.dur, job12.renewableRes})
+        Assert.Equal("", ts.raw.FindBykey(32).post)
+        Assert.Equal({30, 53}, {proj.Jobs, proj.MPMTime})
+        Assert.Equal({11, 15, 16, 10}, proj.RenewableResources.Values)
+
+        Dim ex = Assert.Throws(Of Exception)(Sub() Call New clsPSPLIB().FileToDataSet("missing.sm", proj, clsPSPLIB.eJType.Jobs30))
+        Assert.Equal("File missing.sm not found!", ex.Message)
+    End Sub
+
+    <Fact>
+    Public Sub Mpm_GivesTimesCriticalPathAndLength_OfTheDemoNetwork()
+        Dim tasks = DemoTasks()
+        Dim proj As New clsProject
+        Dim mpm As New MpmAnalyzer
+        mpm.AnaylseTasks(New Dictionary(Of Integer, clsTask)(tasks), tasks, 0, proj)
+
+        Assert.Equal({0, 0, 0, 0, 3, 4, 7}, tasks.Values.Select(Function(t) t.EarliestStart))
+        ' The start task, whose only predecessor is 0, gets no latest times.
+        Assert.Equal({0, 2, 2, 0, 5, 4, 7}, tasks.Values.Select(Function(t) t.LatestStart))
+        Assert.True(proj.CriticalPath.SetEquals({"4", "6", "7"}))
+        Assert.Equal(7, mpm.ProjectLength)
+        Assert.Equal({1, 2, 3, 4, 5, 6}, tasks(7).AggregatedPredecessors.OrderBy(Function(k) k))
+        Assert.Equal({0}, tasks(1).Predecessors)
+        Assert.Equal({0}, tasks(7).Post)
+
+        Assert.True(New clsTaskLib().CalcDemoTask())
+    End Sub
+
+    <Fact>
+    Public Sub Validation_PassesAFeasibleSchedule_AndThrowsForABrokenOne()
+        Dim tasks = DemoTasks()
+        Dim proj As New clsProject
+        ' As in _Calc, the start task stands twice, so that TasksA(key) is the task with that key.
+        proj.TasksA = New List(Of clsTask) From {tasks(1)}
+        proj.TasksA.AddRange(tasks.Values)
+        proj.RenewableResources = New Dictionary(Of String, Integer) From {{"R1", 5}, {"R2", 3}, {"R3", 3}, {"R4", 3}}
+        proj.Fitness = 7
+        For Each task In tasks.Values
+            task.PlanedAt = {0, 0, 0, 0, 3, 4, 7}(task.Key - 1)
+        Next
+        Assert.True(SuccessorValidation(proj))
+        Assert.True(ResourceValidation(proj))
+
+        tasks(5).PlanedAt = 2
+        Assert.Equal("invalid schedule: Task 2 Post 5", Assert.Throws(Of Exception)(Sub() SuccessorValidation(proj)).Message)
+        tasks(5).PlanedAt = 3
+        tasks(1).PlanedAt = -1
+        Assert.Equal("invalid schedule: Task 1 planed negative", Assert.Throws(Of Exception)(Sub() SuccessorValidation(proj)).Message)
+        proj.RenewableResources("R1") = 4
+        Assert.Equal("invalid schedule: RES R1 t 0", Assert.Throws(Of Exception)(Sub() ResourceValidation(proj)).Message)
+    End Sub
+
+    <Fact>
+    Public Sub CloneList_AdmitsAnActivityListOnce_UntilItLeavesThePopulation()
+        Dim seen As New HashSet(Of Integer)
+        Dim al As New HashSet(Of Integer) From {3, 1, 2}
+        Assert.True(IsClone(seen, al))
+        Assert.False(IsClone(seen, New HashSet(Of Integer) From {3, 1, 2}))
+        Assert.True(IsClone(seen, New HashSet(Of Integer) From {1, 2, 3}))
+        UpdateCloneList(seen, al)
+        Assert.True(IsClone(seen, al))
+    End Sub
+
+    <Fact>
+    Public Sub Maths_StandardDeviationDividesByNMinusOne()
+        Assert.Equal(Math.Sqrt(2), Maths.StandardDeviation(New Double() {2, 4}), 10)
+    End Sub
+
+    Private Function DemoTasks() As Dictionary(Of Integer, clsTask)
+        Dim struc As New clsDataStruc
+        Dim ds = struc.CreateDataSet()
+        struc.FillDemoData(ds.Tables("raw"))
+        Return struc.DataToObject(ds)
+    End Function
+End Class
