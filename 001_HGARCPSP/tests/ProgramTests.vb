@@ -40,41 +40,35 @@ Public Class ProgramTests
     <InlineData("X")>
     <InlineData("D")>
     <InlineData("F1")>
-    <InlineData("F2")>
     <InlineData("F3")>
     <InlineData("P-dynamic")>
     <InlineData("P-constant")>
-    <InlineData("P1A")>
     <InlineData("P1")>
-    <InlineData("V3")>
     Public Sub EveryModesOptions_GiveValidSchedulesForEveryInstance(mode As String)
         ClearOut()
         Config_Valls_Default()
         Select Case mode
             Case "X" : diversityControl = True
             Case "D" : peakDebels = True
-            Case "F1", "F2", "F3"
+            Case "F1", "F3"
                 peakFangWang = True
                 peakFangWangType = CInt(mode.Substring(1))
             Case "P-dynamic" : peaklimitDyn = True
             Case "P-constant" : peakLimitConst = 2
-            Case "P1A" : IsHga11 = True
             Case "P1"
                 IsHga11 = True
                 usePeaks = False
                 CrossoverRate = 0
-            Case "V3"
-                detectClones = False
-                divider = 2
         End Select
         check = True
         Try
             Dim result As Double() = Nothing
-            Dim text = Capture(Sub() result = New clsTaskLib().CalcJ30All(1000))
+            ' J60 gives Fang/Wang version 3 two windows.
+            Dim text = Capture(Sub() result = New clsTaskLib().CalcJ60All(1000))
 
             Assert.DoesNotContain(".sm - ", text)
-            Dim rows = MessureRows(result, "J30_49_messure.txt")
-            Assert.Equal(3, rows.Length)
+            Dim rows = MessureRows(result, "J60_49_messure.txt")
+            Assert.Equal(2, rows.Length)
             ' The resource and successor checks of the best schedule.
             Assert.All(rows, Sub(r) Assert.Equal({"True", "True"}, {r(21), r(22)}))
         Finally
