@@ -50,8 +50,6 @@ Public Class MpmAnalyzer
     Private Function Rueck(acttask As clsTask, ByRef ht As Dictionary(Of Integer, clsTask), ByRef projInfo As clsProject) As Boolean
         Try
             For Each parent In acttask.Predecessors
-                ' Stops at tasks whose only predecessor is 0; they get no latest times here.
-                If (acttask.Predecessors.Count = 1 And acttask.Predecessors(0) = 0) Then Return True
                 Dim res As Integer = Me.ProjectLength
                 ' Latest finish is the smallest successor LatestStart, capped at ProjectLength. A
                 ' task without successors is the end and sets ProjectLength, so it has to be
@@ -85,8 +83,8 @@ Public Class MpmAnalyzer
                     End If
 
                 End If
-                'Crawling Up the Hierarchy
-                Rueck(ht(parent), ht, projInfo)
+                'Crawling Up the Hierarchy; predecessor 0 is the project start and has no task.
+                If parent <> 0 Then Rueck(ht(parent), ht, projInfo)
 
             Next
             Return True
@@ -133,9 +131,9 @@ Public Class MpmAnalyzer
                         For Each newpre As Long In task.Predecessors
                             If (newpre <> 0) Then
                                 Dim pretask As clsTask = list(newpre)
-                                ' EarliestFinish 0 with positive duration marks a task not yet
-                                ' computed; zero-duration tasks count as done.
-                                If (pretask.EarliestFinish = 0 AndAlso pretask.Duration > 0) Then
+                                ' A predecessor still in working is not yet computed, whatever
+                                ' its duration.
+                                If working.ContainsKey(pretask.Key) Then
                                     isOk = False
                                     Exit For
                                 End If

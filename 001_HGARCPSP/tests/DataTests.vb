@@ -33,15 +33,34 @@ Public Class DataTests
         mpm.AnaylseTasks(New Dictionary(Of Integer, clsTask)(tasks), tasks, 0, proj)
 
         Assert.Equal({0, 0, 0, 0, 3, 4, 7}, tasks.Values.Select(Function(t) t.EarliestStart))
-        ' The start task, whose only predecessor is 0, gets no latest times.
         Assert.Equal({0, 2, 2, 0, 5, 4, 7}, tasks.Values.Select(Function(t) t.LatestStart))
-        Assert.True(proj.CriticalPath.SetEquals({"4", "6", "7"}))
+        ' The start task, whose only predecessor is 0, is on the critical path too.
+        Assert.True(proj.CriticalPath.SetEquals({"1", "4", "6", "7"}))
         Assert.Equal(7, mpm.ProjectLength)
         Assert.Equal({1, 2, 3, 4, 5, 6}, tasks(7).AggregatedPredecessors.OrderBy(Function(k) k))
         Assert.Equal({0}, tasks(1).Predecessors)
         Assert.Equal({0}, tasks(7).Post)
 
         Assert.True(New clsTaskLib().CalcDemoTask())
+    End Sub
+
+    <Fact>
+    Public Sub Mpm_WaitsForAMilestoneAtTheEndOfTheLongerChain()
+        ' 1 - 2 (1) - 5 (2) - 6 and 1 - 3 (5) - 4 (milestone) - 5.
+        Dim struc As New clsDataStruc
+        Dim ds = struc.CreateDataSet()
+        For Each job In {"1;0;;2,3", "2;1;1;5", "3;5;1;4", "4;0;3;5", "5;2;2,4;6", "6;0;5;"}
+            Dim f = job.Split(";"c)
+            ds.Tables("raw").Rows.Add(CLng(f(0)), "Task" & f(0), f(1), f(2), f(3), "R1@0;R2@0;R3@0;R4@0")
+        Next
+        Dim tasks = struc.DataToObject(ds)
+        Dim proj As New clsProject
+        Dim mpm As New MpmAnalyzer
+        mpm.AnaylseTasks(New Dictionary(Of Integer, clsTask)(tasks), tasks, 0, proj)
+
+        Assert.Equal({0, 0, 0, 5, 5, 7}, tasks.Values.Select(Function(t) t.EarliestStart))
+        Assert.Equal(7, mpm.ProjectLength)
+        Assert.True(proj.CriticalPath.SetEquals({"1", "3", "4", "5", "6"}))
     End Sub
 
     <Fact>
