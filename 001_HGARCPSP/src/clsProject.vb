@@ -36,9 +36,9 @@ Public Class clsProject
         aClone.TasksA = New List(Of clsTask)
         TasksA.ForEach(Sub(item) aClone.TasksA.Add(DirectCast(item.Clone, clsTask)))
         ' With reset, timing values return to their MPM values and planning and priority values go
-        ' to zero; only list indexes 1, 3, 5 and so on are visited.
+        ' to zero.
         If reset Then
-            For i = 1 To aClone.TasksA.Count - 1 Step 2
+            For i = 0 To aClone.TasksA.Count - 1
                 Dim aTask As clsTask = aClone.TasksA(i)
                 aTask.EarliestStart = aTask.MpmEarliestStart
                 aTask.EarliestFinish = aTask.MpmEarliestFinish

@@ -617,7 +617,8 @@ Public Class clsRegretCalc
                 ' Keys 0 and 1 are never chosen here. If no ready activity beat the initial bound,
                 ' the step fails with an exception.
                 If maxmaxnode > 1 Then
-                    PlanResource(maxmaxsez, maxmaxres, maxmaxdur, maxmaxnode, ProjInfo.actMaxResource, ProjInfo.actPeakResource, ProjInfo.odiagram, justify)
+                    ' For Right maxmaxsez is the finish, so the load is booked from the start.
+                    PlanResource(maxmaxsez - If(justify = eJustifyDirection.Right, maxmaxdur, 0), maxmaxres, maxmaxdur, maxmaxnode, ProjInfo.actMaxResource, ProjInfo.actPeakResource, ProjInfo.odiagram, justify)
                     list.Add(maxmaxnode)
                     proj.TasksA(maxmaxnode).PlanedAt = maxmaxsez - If(justify = eJustifyDirection.Right, maxmaxdur, 0)
                     readyList.Remove(maxmaxnode)
@@ -875,10 +876,10 @@ Public Class clsRegretCalc
                         task.RegretValue1 = CalcRegret1(task.PriorityValue, actCompareValue, myconst.rbrs_obj_min)
 
                         If order Is Nothing Then
-                            task.RegretValue2 = CalcRegret2(task.RegretValue1, alpha, actCompareValue)
+                            task.RegretValue2 = CalcRegret2(task.RegretValue1, alpha, constE)
                         Else
                             If myconst.Reg2Enabled Then
-                                task.RegretValue2 = CalcRegret2(task.RegretValue1, alpha, actCompareValue)
+                                task.RegretValue2 = CalcRegret2(task.RegretValue1, alpha, constE)
                             Else
 
                                 task.RegretValue2 = task.PriorityValue

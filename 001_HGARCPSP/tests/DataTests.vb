@@ -64,19 +64,29 @@ Public Class DataTests
     End Sub
 
     <Fact>
+    Public Sub Sampling_WeighsEachCandidateByItsRegretPlusEpsilon()
+        Config_Valls_Default()
+        RandNum = New Random(1)
+        Dim proj = DemoProject()
+        Dim list = New clsRegretCalc().CalcRegretBiasedRandomSampling_Hartmann(proj, 1, 1, clsRegretCalc.ePrioRule.SEZ)
+
+        Assert.Equal({1, 2, 3, 4, 5, 6, 7}, list.OrderBy(Function(k) k))
+        ' Weight (regret + epsilon) ^ alpha, with epsilon 1 and alpha 1.
+        Assert.All(proj.TasksA.Skip(2), Sub(t) Assert.Equal(t.RegretValue1 + 1, t.RegretValue2))
+    End Sub
+
+    <Fact>
     Public Sub Validation_PassesAFeasibleSchedule_AndThrowsForABrokenOne()
-        Dim tasks = DemoTasks()
-        Dim proj As New clsProject
-        ' As in _Calc, the start task stands twice, so that TasksA(key) is the task with that key.
-        proj.TasksA = New List(Of clsTask) From {tasks(1)}
-        proj.TasksA.AddRange(tasks.Values)
-        proj.RenewableResources = New Dictionary(Of String, Integer) From {{"R1", 5}, {"R2", 3}, {"R3", 3}, {"R4", 3}}
+        Dim proj = DemoProject()
+        Dim tasks = proj.TasksA
         proj.Fitness = 7
-        For Each task In tasks.Values
+        For Each task In tasks
             task.PlanedAt = {0, 0, 0, 0, 3, 4, 7}(task.Key - 1)
         Next
         Assert.True(SuccessorValidation(proj))
         Assert.True(ResourceValidation(proj))
+        ' A reset copy starts every task unplanned.
+        Assert.All(proj.Clone().TasksA, Sub(t) Assert.Equal(0, t.PlanedAt))
 
         tasks(5).PlanedAt = 2
         Assert.Equal("invalid schedule: Task 2 Post 5", Assert.Throws(Of Exception)(Sub() SuccessorValidation(proj)).Message)
@@ -108,5 +118,22 @@ Public Class DataTests
         Dim ds = struc.CreateDataSet()
         struc.FillDemoData(ds.Tables("raw"))
         Return struc.DataToObject(ds)
+    End Function
+
+    ''' <summary>
+    ''' The demo network set up as _Calc sets up an instance: MPM values kept, and the start task
+    ''' twice, so that TasksA(key) is the task with that key.
+    ''' </summary>
+    Private Function DemoProject() As clsProject
+        Dim tasks = DemoTasks()
+        Dim proj As New clsProject
+        Call New MpmAnalyzer().AnaylseTasks(New Dictionary(Of Integer, clsTask)(tasks), tasks, 0, proj)
+        For Each task In tasks.Values
+            task.MpmLatestFinish = task.LatestFinish
+        Next
+        proj.TasksA = New List(Of clsTask) From {tasks(1)}
+        proj.TasksA.AddRange(tasks.Values)
+        proj.RenewableResources = New Dictionary(Of String, Integer) From {{"R1", 5}, {"R2", 3}, {"R3", 3}, {"R4", 3}}
+        Return proj
     End Function
 End Class
