@@ -12,12 +12,13 @@ Public Class clsDiagrammCreator
                                      ByVal projInfo As clsProject,
                                      Optional ByVal mover As Integer = 0) As Boolean
         Try
-            Dim wfile As New StreamWriter(sFilename, False, System.Text.Encoding.Default)
+            Using wfile As New StreamWriter(sFilename, False, System.Text.Encoding.Default)
             Dim dimCreator As New clsDiagrammCreator
             wfile.WriteLine(dimCreator.GenerateHtml(diagramm, projInfo, mover))
 
             wfile.Close()
             dimCreator = Nothing
+            End Using
             Return True
         Catch ex As Exception
             Throw

@@ -29,7 +29,7 @@ Public Class clsPSPLIB
             Dim MyData As ActivityTask.rawDataTable = t.raw
             Dim sType As String = ""
             If System.IO.File.Exists(sFile) Then
-                Dim sr As New System.IO.StreamReader(sFile)
+                Using sr As New System.IO.StreamReader(sFile)
                 Do While sr.EndOfStream = False
                     Dim sLine As String = sr.ReadLine
                     ' A header line picks the section for the lines that follow, and a line
@@ -134,6 +134,7 @@ Public Class clsPSPLIB
                     End Select
                     cnt += 1
                 Loop
+                End Using
             Else
                 Throw New Exception("File " & sFile & " not found!")
             End If

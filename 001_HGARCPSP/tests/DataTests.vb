@@ -9,7 +9,10 @@ Public Class DataTests
     <Fact>
     Public Sub FileToDataSet_ReadsTheSmLayout_AndThrowsForAMissingFile()
         Dim proj As clsProject = Nothing
-        Dim ts = New clsPSPLIB().FileToDataSet(Path.Combine(AppDir, "INPUT", "J30", "j301_1.sm"), proj, clsPSPLIB.eJType.Jobs30)
+        Dim sm = Path.Combine(AppDir, "INPUT", "J30", "j301_1.sm")
+        Dim ts = New clsPSPLIB().FileToDataSet(sm, proj, clsPSPLIB.eJType.Jobs30)
+        ' The reader is closed: the file opens exclusively.
+        File.Open(sm, FileMode.Open, FileAccess.ReadWrite, FileShare.None).Dispose()
 
         Assert.Equal(32, ts.raw.Rows.Count)
         Assert.Equal("2,3,4,5,6,7,15,16", ts.raw.FindBykey(1).post)
