@@ -456,12 +456,12 @@ Public Class clsTaskLib
                 Dim r As HashSet(Of Integer) = regretCalc.CalcRegretBiasedRandomSampling_Hartmann(newProj, 1, 1, clsRegretCalc.ePrioRule.SEZ, Nothing, myconst.planDirect, If(myconst.planDirect = True, resStruc, Nothing))
                 Dim RPV As Integer
 
-                ' With planDirect the sampler schedules newProj itself and sol_nbg is set to
-                ' newProj instead of the clone. Otherwise the returned activity list is decoded
-                ' into the clone by _ALtoSCH.
+                ' With planDirect the sampler schedules newProj itself and sol_nbg is set to a
+                ' copy of that schedule, since the next pass schedules newProj again. Otherwise
+                ' the returned activity list is decoded into the clone by _ALtoSCH.
                 If myconst.planDirect Then
                     RPV = CInt(newProj.Fitness)
-                    sol_nbg = newProj
+                    sol_nbg = newProj.Clone(False)
                 Else
                     RPV = _ALtoSCH(r, sol_nbg, diagramStrucA, resStruc)
                 End If
@@ -536,6 +536,7 @@ Public Class clsTaskLib
                         justify_left = newProj.Clone()
                         diagramStrucA = New Dictionary(Of String, Integer()())
                         RPV = _ALtoSCH(left_orig, justify_left, diagramStrucA, resStruc)
+                        left_orig_justified = justify_left.ActivtyList
                     Else
                         justify_left = justify_right.Clone(False, True)
                         If myconst.justifyEx Then
@@ -849,6 +850,7 @@ Public Class clsTaskLib
                             dLeftCombined = newProj.Clone()
                             diagramStrucA = New Dictionary(Of String, Integer()())
                             RPV = _ALtoSCH(orig, dLeftCombined, diagramStrucA, resStruc)
+                            orig_2 = dLeftCombined.ActivtyList
                         Else
                             dLeftCombined = dRightCombined.Clone(False, True)
 
@@ -909,7 +911,8 @@ Public Class clsTaskLib
             Dim actEndTime2 As Date = Now
             Dim total2 As TimeSpan = Now - copyactEndTime
 
-            calcNeighbourhoodProc = Now - actEndTime2
+            ' Phase-two sampling, since copyactStartTime was set after phase one.
+            calcNeighbourhoodProc = Now - copyactStartTime
 
 
             If myconst.countClones Then
@@ -1003,7 +1006,7 @@ Public Class clsTaskLib
                 End While
             End If
 
-            ' Covers phase-two sampling and its genetic search.
+            ' Covers the genetic search of phase two.
             calcHGARandom = Now - actEndTime2
 
 
@@ -1012,6 +1015,9 @@ Public Class clsTaskLib
             Dim bToEndOfDay As Boolean = True
             Dim bNoRes As Boolean = True
 
+            ' Diversity control leaves the list in biased-fitness order; the best makespan goes
+            ' first for the checks and the result row.
+            If myconst.diversityControl Then listMutations.Sort(Function(a, b) a.Value.Fitness.CompareTo(b.Value.Fitness))
             bNoRes = myconst.ResourceValidation(listMutations.Item(0).Value)
             bToEndOfDay = myconst.SuccessorValidation(listMutations.Item(0).Value)
 
@@ -1178,18 +1184,19 @@ Public Class clsTaskLib
             Console.Write(sLib.Replace("*.sm", "") + "-" + maxSchedule.ToString + ": init ...")
             For Each file As String In arFiles
                 Try
-                    ' Files before startat are skipped but still advance id2. The averages
-                    ' therefore divide by them, and the standard deviation counts them as zeros.
+                    ' Files before startat are skipped but still advance id2. id counts the files
+                    ' run, which fill datacollection and divide the deviations.
                     If id2 >= startat Then
                         Dim results As Double() = _Calc(file, dStart, type, maxSchedule)
 
                         runningAverageY = runningAverageY + results(1)
-                        datacollection(id2) = results(0)
-                        runAvgX = runAvgX + datacollection(id2)
+                        datacollection(id) = results(0)
+                        runAvgX = runAvgX + datacollection(id)
                         runAvgZ = runAvgZ + results(2)
+                        id += 1
                     End If
-                    ' A file whose run throws does not advance id2. The next file takes its slot
-                    ' in datacollection, and the failure is left out of the averages.
+                    ' A file whose run throws advances neither counter, and the failure is left
+                    ' out of the averages.
                     id2 += 1
 
 
@@ -1208,11 +1215,11 @@ Public Class clsTaskLib
                 End Try
             Next
 
-            Dim stddev As Double = Maths.StandardDeviation(datacollection)
+            Dim stddev As Double = Maths.StandardDeviation(datacollection.Take(id).ToArray())
 
             ' The fifth element is the run start as the whole number yyyyMMddHHmmss, which reads
             ' the same in every culture.
-            Return New Double() {runAvgX / id2, stddev, runningAverageY / id2, runAvgZ / id2, CDbl(dStart.ToString("yyyyMMddHHmmss"))}
+            Return New Double() {runAvgX / id, stddev, runningAverageY / id2, runAvgZ / id, CDbl(dStart.ToString("yyyyMMddHHmmss"))}
 
         Catch ex As Exception
             Throw

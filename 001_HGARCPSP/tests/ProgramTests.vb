@@ -116,6 +116,18 @@ Public Class ProgramTests
     End Sub
 
     <Fact>
+    Public Sub CalcJ120All_AveragesOnlyTheFilesFromStartat()
+        ClearOut()
+        Config_Valls_Default()
+        Dim result As Double() = Nothing
+        Capture(Sub() result = New clsTaskLib().CalcJ120All(1000, False, 1))
+
+        ' The first file is skipped; the deviation from MPM is the one file run.
+        Dim row = MessureRows(result, "J120_23_messure.txt").Single()
+        Assert.Equal(100 * (CDbl(row(15)) - CDbl(row(5))) / CDbl(row(5)), result(0), 3)
+    End Sub
+
+    <Fact>
     Public Sub CalcAll_RaisesProgressForEachFile()
         Config_Valls_Default()
         Dim seen As New List(Of String)
