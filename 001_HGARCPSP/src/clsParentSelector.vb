@@ -7,8 +7,7 @@ Public Class clsParentSelector
     End Enum
 
     ''' <summary>
-    ''' With randomType 1 the result lies in min..max inclusive; otherwise Random.Next excludes max,
-    ''' so the two modes give different ranges.
+    ''' The result lies in min..max inclusive in both modes.
     ''' </summary>
     Public Function RandomNumber(ByVal min, ByVal max)
         If randomType = 1 Then
@@ -18,7 +17,7 @@ Public Class clsParentSelector
             Return Int(min + ((max - min) + 1) * FR)
         Else
             If randInit Then RandNum = New System.Random()
-            Return RandNum.Next(min, max)
+            Return RandNum.Next(min, max + 1)
         End If
     End Function
 

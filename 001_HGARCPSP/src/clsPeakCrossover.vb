@@ -340,7 +340,8 @@ Public Class clsPeakCrossover
                                 doSwap = True
                             End If
                         Else
-                            If randInit Then
+                            ' Seeded once per child, before its first pair, as Randomize above.
+                            If randInit AndAlso i = 1 Then
                                 RandNum = New Random()
                             End If
                             If RandNum.NextDouble() <= r Then
@@ -408,6 +409,7 @@ Public Class clsPeakCrossover
                         LeftCloned = Child.Clone(True, False)
                         LeftCloned.ActivtyList = New HashSet(Of Integer)
                         _ALtoSCH(RightLst, LeftCloned, res_hash)
+                        LeftCloned.GenerationType += "_LeftJustified" + If(justifyEx, "Ex", "")
                     Else
                         LeftCloned = RightCloned.Clone(False, True)
                         Dim LstLeftAL As HashSet(Of Integer)
@@ -420,7 +422,6 @@ Public Class clsPeakCrossover
                         End If
                         mk = LeftCloned.TasksA.Last.PlanedAt
                     End If
-                    LeftCloned.GenerationType += "_LeftJustified" + If(justifyEx, "Ex", "")
                     children.Add(New clsProjectPair With {.father = LeftCloned, .mother = RightCloned})
                 Catch ex As Exception
                     ' If justification throws, two plain copies of the child take its place, so

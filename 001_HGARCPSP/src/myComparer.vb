@@ -3,6 +3,7 @@ Friend Class myComparer
     Public Function Equals(x() As Integer, y() As Integer) As Boolean Implements System.Collections.Generic.IEqualityComparer(Of Integer()).Equals
         Try
             Dim IMax As Integer = x.Length - 1
+            If y.Length <> x.Length Then Return False
             ' The first differing position ends the comparison.
             For i As Integer = 0 To IMax
                 If x(i) <> y(i) Then

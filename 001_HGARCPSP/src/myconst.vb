@@ -760,7 +760,9 @@ Public Module myconst
         Dim result(0 To num_rows - 1, 0 To num_cols - 1) As T
 
         For r = 0 To num_rows - 1
-            Array.Copy(values, col_min, result, 0, col_max)
+            For c = 0 To num_cols - 1
+                result(r, c) = values(r + row_min)(c + col_min)
+            Next c
         Next r
         Return result
     End Function
