@@ -13,11 +13,7 @@ Public Class clsDiagrammCreator
                                      Optional ByVal mover As Integer = 0) As Boolean
         Try
             Using wfile As New StreamWriter(sFilename, False, System.Text.Encoding.Default)
-            Dim dimCreator As New clsDiagrammCreator
-            wfile.WriteLine(dimCreator.GenerateHtml(diagramm, projInfo, mover))
-
-            wfile.Close()
-            dimCreator = Nothing
+                wfile.WriteLine(New clsDiagrammCreator().GenerateHtml(diagramm, projInfo, mover))
             End Using
             Return True
         Catch ex As Exception
@@ -32,7 +28,6 @@ Public Class clsDiagrammCreator
     Public Shared Function WriteOptFile(sfilename As String, projInfo As clsProject) As Boolean
         Try
             Dim wfile As New StreamWriter(sfilename, False, System.Text.Encoding.Default)
-            Dim dimCreator As New clsDiagrammCreator
             wfile.WriteLine("n_res = " & projInfo.RenewableResources.Count & ";")
             wfile.WriteLine("rc = [" & myconst.DicToString(projInfo.RenewableResources, ", ") & "];")
             wfile.WriteLine("n_tasks = " & projInfo.TasksA.Count & ";")
@@ -43,7 +38,6 @@ Public Class clsDiagrammCreator
             wfile.WriteLine("tailt = [" & myconst.PlanedToString(projInfo).ToString() & "];")
 
             wfile.Close()
-            dimCreator = Nothing
             Return True
         Catch ex As Exception
             Throw

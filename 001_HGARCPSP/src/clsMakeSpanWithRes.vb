@@ -56,14 +56,9 @@ Public Class clsMakeSpanWithRes
                 Dim duration As Integer = actTask.Duration
                 ' Resource-Array vom Vorgang aus Resourcen-Tabelle entnehmen
                 Dim res = res_hash(act)
-                'Array für die verfügbaren Resourcen der Aktivität
-                Dim avail_res(scheduleInfos.count) As Integer
 
-                Dim delta = 0
-                Dim diagAdjust As Boolean
                 ' Check the resources
-                delta = ResourceContraintCalc(projInfo, justify, res, earliestEnd, duration, actTask.Key, scheduleInfos.maxres, scheduleInfos.actMaxResource, scheduleInfos.actPeakResource, Nothing, scheduleInfos.odiagram)
-                diagAdjust = False
+                Dim delta = ResourceContraintCalc(projInfo, justify, res, earliestEnd, duration, actTask.Key, scheduleInfos.maxres, scheduleInfos.actMaxResource, scheduleInfos.actPeakResource, Nothing, scheduleInfos.odiagram)
 
 
                 ' Finish is start plus shift plus duration, e.g. 7 + 2 + 3 = 12; the largest
@@ -174,7 +169,6 @@ Public Class clsMakeSpanWithRes
             Dim tmp As Integer
             Dim startPoint As Integer = 0
             Dim endPoint As Integer = 0
-            Dim task As Integer = tasknr
 
             Dim delta As Integer = 0
             Dim constraint As Boolean

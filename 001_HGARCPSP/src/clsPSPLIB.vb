@@ -23,8 +23,6 @@ Public Class clsPSPLIB
     End Function
     Public Function FileToDataSet(ByVal sFile As String, ByRef projInfo As clsProject, ByVal nType As eJType) As ActivityTask
         Try
-            Dim ds As New clsDataStruc
-            Dim cnt As Integer = 0
             Dim t As New ActivityTask
             Dim MyData As ActivityTask.rawDataTable = t.raw
             Dim sType As String = ""
@@ -132,7 +130,6 @@ Public Class clsPSPLIB
                                 End If
                             End If
                     End Select
-                    cnt += 1
                 Loop
                 End Using
             Else
@@ -143,13 +140,12 @@ Public Class clsPSPLIB
             ' get 1 appended to pre. Successor keys without a row are skipped, and an empty post
             ' splits to one empty string, which is ignored.
             For Each a As ActivityTask.rawRow In MyData.Rows
-                Dim mappedkey As Integer = a.key
                 ar = a.post.Split(",")
                 For Each k As String In ar
                     If k <> "" Then
                         Dim b As ActivityTask.rawRow = MyData.FindBykey(CLng(k))
                         If Not b Is Nothing Then
-                            b.pre &= IIf(b.pre = "", "", ",") & mappedkey
+                            b.pre &= IIf(b.pre = "", "", ",") & a.key
                         End If
                     End If
                 Next

@@ -54,11 +54,9 @@ Public Class clsPeakCrossover
             Dim mk As Integer = activctyCalcer.CalcMakeSpan(al, proj, ress, res_hash, clsMakeSpanWithRes.eDirection.Left, False)
             proj.Fitness = mk
             proj.ActivtyList = GetAL(proj)
-            If (proj.TasksA.Last.PlanedAt < mk) Then
-            End If
             If check Then
-                Dim checkSucc As Boolean = SuccessorValidation(proj)
-                Dim checkRes As Boolean = ResourceValidation(proj)
+                SuccessorValidation(proj)
+                ResourceValidation(proj)
             End If
             proj.PlanedTimes = PlanedToString(proj)
             Return mk
@@ -362,18 +360,14 @@ Public Class clsPeakCrossover
                         lst.Add(l(i))
                     Next
                     Child.ActivtyList = lst
-                    If True Then
-                        mk = _ALtoSCH(lst, Child, res_hash)
-                    End If
+                    mk = _ALtoSCH(lst, Child, res_hash)
                 End If
 
                 ' With peaks, mk is still 0 and the rebuilt list has no schedule yet, so it is
                 ' always rescheduled, whether swapped or not.
                 If usePeaks AndAlso (peaks.Count > 0) AndAlso (Not swapped) Then
                     'even repair Unconstraint Swap
-                    If True Then
-                        mk = _ALtoSCH(lst, Child, res_hash)
-                    End If
+                    mk = _ALtoSCH(lst, Child, res_hash)
                 End If
                 Child.Fitness = mk
 

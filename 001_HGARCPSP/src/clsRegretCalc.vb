@@ -314,8 +314,8 @@ Public Class clsRegretCalc
             proj.ActivtyList = GetAL(proj)
 
             If myconst.check Then
-                Dim t1 As Boolean = SuccessorValidation(proj)
-                Dim t2 As Boolean = ResourceValidation(proj)
+                SuccessorValidation(proj)
+                ResourceValidation(proj)
             End If
 
             Return proj.ActivtyList
@@ -414,8 +414,8 @@ Public Class clsRegretCalc
             proj.ActivtyList = GetAL(proj)
 
             If myconst.check Then
-                Dim t1 As Boolean = SuccessorValidation(proj)
-                Dim t2 As Boolean = ResourceValidation(proj)
+                SuccessorValidation(proj)
+                ResourceValidation(proj)
             End If
 
             Return proj.ActivtyList
@@ -693,8 +693,8 @@ Public Class clsRegretCalc
             proj.PlanedTimes = PlanedToString(proj)
 
             If myconst.check Then
-                Dim t1 As Boolean = SuccessorValidation(proj)
-                Dim t2 As Boolean = ResourceValidation(proj)
+                SuccessorValidation(proj)
+                ResourceValidation(proj)
             End If
 
             Return list
@@ -797,7 +797,6 @@ Public Class clsRegretCalc
                         If Not newlist.Contains(succ) And Not doneList.Contains(succ) Then
                             Dim isTrue As Boolean = True
                             Dim succtask = proj.TasksA(succ)
-                            Dim compvalue As Integer = 0
 
                             For Each pre In succtask.Predecessors
                                 If Not doneList.Contains(pre) Then
@@ -937,9 +936,7 @@ Public Class clsRegretCalc
 
                     Dim pktdur As Integer = workertask.Duration
                     Dim res = res_hash(workertask.Key)
-                    Dim planzw(schI.count) As Integer
                     Dim tmppla As Integer
-                    tmppla = 0
 
                     Dim sez = workertask.EarliestStart
 
@@ -979,8 +976,8 @@ Public Class clsRegretCalc
                 projInfo.Fitness = projInfo.TasksA.Last.PlanedAt
                 If projInfo.Fitness <> MakeSpan Then Throw New Exception("Error Calc Makespan Hartmann")
                 If myconst.check Then
-                    Dim t1 As Boolean = SuccessorValidation(projInfo)
-                    Dim t2 As Boolean = ResourceValidation(projInfo)
+                    SuccessorValidation(projInfo)
+                    ResourceValidation(projInfo)
 
                 End If
 

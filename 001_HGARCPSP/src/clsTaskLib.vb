@@ -1,5 +1,4 @@
 Imports System.IO
-Imports mathe
 Imports Microsoft.VisualBasic
 
 ''' <summary>
@@ -11,11 +10,8 @@ Imports Microsoft.VisualBasic
 Public Class clsTaskLib
 
     Private ProjectLength As Integer = 0
-    Private ProjectCalculated As Boolean = False
 
     Public Event Progress(ByVal nIt As Integer, ByVal nSum As Integer)
-
-    Private avg As Single
 
     ''' <summary>
     ''' Creates OUT\&lt;start time&gt;\ under the program folder and copies the template from INPUT
@@ -179,10 +175,8 @@ Public Class clsTaskLib
             proj.ActivtyList = myconst.GetAL(proj)
             proj.PlanedTimes = myconst.PlanedToString(proj)
             If myconst.check Then
-                Dim analyseSuc As Boolean = myconst.SuccessorValidation(proj)
-                Dim analyseRes As Boolean = myconst.ResourceValidation(proj)
-            End If
-            If proj.TasksA.Last.PlanedAt < value Then
+                myconst.SuccessorValidation(proj)
+                myconst.ResourceValidation(proj)
             End If
             Return value
         Catch ex As Exception
@@ -285,7 +279,6 @@ Public Class clsTaskLib
 
             bDetailedMessure = New HashSet(Of Integer)
 
-            Dim bDocument As Boolean = False
             Dim bPrint As Boolean = False
 
             Dim sCode As String = ""
@@ -319,7 +312,6 @@ Public Class clsTaskLib
             Dim neighbourOptSpan As Integer = 0
             newProj.CriticalPath = New HashSet(Of String)
             ProjectLength = 0
-            ProjectCalculated = False
             If bPrint Then
                 newProj.InputFile = (New System.IO.FileInfo(sFile)).Name
 
@@ -329,26 +321,17 @@ Public Class clsTaskLib
 
             Dim constr As New clsDataStruc
             Dim dictTasks As Dictionary(Of Integer, clsTask) = constr.DataToObject(ts)
-            Dim total As New TimeSpan
             Dim calcTime As New TimeSpan
             Dim calcMPM As New TimeSpan
             Dim calcHGARandom As New TimeSpan
             Dim calcHGAPeakCrossover As New TimeSpan
             Dim calcNeighbourhoodProc As New TimeSpan
 
-            Dim actStartTime As Date
             Dim actEndTime As Date
 
             Dim copyactStartTime As Date
-            Dim copyactEndTime As Date
-
-            Dim neighbourFit As Integer
 
             copyactStartTime = Now
-
-            Dim bStart As Boolean = True
-
-            Dim dictNeighbour As New Dictionary(Of Integer, clsTask)
 
             Dim s As String = (New System.IO.FileInfo(sFile)).Name
             'leads to 
@@ -366,11 +349,8 @@ Public Class clsTaskLib
 
             Dim i As Integer = getInstanceCount(vars)
             Dim o As Single() = getParameter(vars, i, CInt(j))
-            Dim params As Object() = {duration_par, o(0), o(1), o(2)}
-            Dim paramInstance As String = "," + j + "," + k
 
             Dim alpha As Single = o(0)
-            Dim kappa As Single = o(1)
             Dim gamma As Single = o(2)
 
             Dim optcounter As Integer = 0
@@ -430,20 +410,10 @@ Public Class clsTaskLib
 
             copyactStartTime = Now
 
-            Dim propSpesification As Integer = 1000
-            Dim duration As String = ""
-
-            copyactStartTime = Now
-
-            Dim resStrucA As New Dictionary(Of String, Dictionary(Of String, Integer()()))
-            Dim hashCalc As Long = 0
-
             Dim countA As Long = 0
 
             Dim listNeighbours As New List(Of KeyValuePair(Of Single, clsProject))
 
-            Dim diagramStruc As Dictionary(Of String, Integer()()) = Nothing
-            Dim initRes As Integer
             Dim regretCalc As New clsRegretCalc
             Dim count As Integer = 0
             While countA <= popSize
@@ -468,7 +438,6 @@ Public Class clsTaskLib
 
                 Dim best_makespan As Integer = RPV
 
-                Dim InputLeftJustified As Integer = best_makespan
                 Dim doAdd As Boolean = True
                 If myconst.detectClones Then
                     doAdd = myconst.IsClone(bDetailedMessure, r)
@@ -507,13 +476,12 @@ Public Class clsTaskLib
                     fEZ_right = RPV
                     justify_right.PeakSum = 1
 
-                    Dim justifyRight As Integer = RPV
                     doAdd = True
                     If myconst.detectClones Then
                         doAdd = myconst.IsClone(bDetailedMessure, left_orig)
                     End If
                     If doAdd Then
-                        listNeighbours.Add(New KeyValuePair(Of Single, clsProject)(justifyRight, justify_right))
+                        listNeighbours.Add(New KeyValuePair(Of Single, clsProject)(RPV, justify_right))
                     End If
                 Catch ex As Exception
 
@@ -606,12 +574,10 @@ Public Class clsTaskLib
             ' values(1) and drives the remaining-time estimate.
             calcTime = Now - copyactStartTime
 
-            Dim HGACounter As Integer = 0
             ' Without IsHga11, phase one stops at half the budget (5000 gives 2500) and phase two
             ' fills up to maxSched. With IsHga11, phase one may use the whole budget, and
             ' duration_par is reset to 1 for both phases.
             Dim inits As Integer = maxSched
-            Dim childs As Integer
             If Not myconst.IsHga11 Then
                 inits = CInt(maxSched / 2)
             Else
@@ -622,7 +588,6 @@ Public Class clsTaskLib
                 While totalNeighbours <= inits
 
 
-                    Dim oldCloneCheck As Integer = 0
                     Dim p As New clsParentSelector
                     Dim setNeighbours As Dictionary(Of Integer, clsProjectPair) = p.GeneratePairs(duration_par, listNeighbours, popSize)
 
@@ -642,8 +607,6 @@ Public Class clsTaskLib
                     If Not myconst.countClones Then
                         dic1 = listNeighbours.Count
                     End If
-
-                    Dim rndIndex As Integer
 
                     Dim childsCount As Integer = listNeighbours.Count - 1
 
@@ -726,7 +689,6 @@ Public Class clsTaskLib
             bDetailedMessure = New HashSet(Of Integer)
 
             Dim listMutations As New List(Of KeyValuePair(Of Single, clsProject))
-            Dim setMutations As Dictionary(Of Integer, clsProjectPair)
 
             ' Phase two starts from the single first schedule of phase one and samples around its
             ' activity list.
@@ -735,8 +697,6 @@ Public Class clsTaskLib
             If listNeighbours.First.Value.Fitness = newProj.MPMTime Then
                 bAbortLimit = True
             End If
-
-            Dim mutationCounter As Integer = 0
 
 
             Dim opCountA As Integer = 0
@@ -841,7 +801,6 @@ Public Class clsTaskLib
                     End If
 
                     'Begin Justification Left
-                    Dim justifyEx As Boolean
                     doAdd = True
                     Try
                         Dim dLeftCombined As New clsProject
@@ -898,7 +857,6 @@ Public Class clsTaskLib
                     End If
                     'End Justification Left
 
-                    mutationCounter += 1
                     opCountA += 3
                 End While
             End If
@@ -909,7 +867,6 @@ Public Class clsTaskLib
             Dim mutationOptSpan As Integer = CInt(listMutations.First.Value.Fitness)
 
             Dim actEndTime2 As Date = Now
-            Dim total2 As TimeSpan = Now - copyactEndTime
 
             ' Phase-two sampling, since copyactStartTime was set after phase one.
             calcNeighbourhoodProc = Now - copyactStartTime
@@ -926,7 +883,6 @@ Public Class clsTaskLib
             If Not bAbortLimit Then
                 While totalNeighbours <= maxSched
 
-                    Dim oldCloneCheck As Integer = 0
                     Dim p As New clsParentSelector
                     setNeighboursA = p.GeneratePairs(duration_par, listMutations, CInt(popSize / 2))
 
@@ -953,8 +909,6 @@ Public Class clsTaskLib
                         bAbortLimit = True
                         Exit While
                     End If
-
-                    Dim rndIndex As Integer
 
                     Dim childsCount As Integer = listMutations.Count - 1
 
@@ -1010,8 +964,6 @@ Public Class clsTaskLib
             calcHGARandom = Now - actEndTime2
 
 
-            total = Now - starttime
-            Dim counter As Integer = listMutations.Count
             Dim bToEndOfDay As Boolean = True
             Dim bNoRes As Boolean = True
 
@@ -1039,7 +991,7 @@ Public Class clsTaskLib
             ' One semicolon-separated row per instance, appended to the shared result file, so the
             ' column order must stay fixed. TimeSpan dots become commas. optimumUB appears twice,
             ' and the empty field before bNoRes is part of the layout.
-            sMessage = sCode + ";" + k + ";" + duration_par.ToString + ";" + alpha.ToString + ";" + gamma.ToString + ";" + CInt(newProj.MPMTime).ToString + ";" + optimumUB.ToString + ";" + ProjectLength.ToString + ";" + String.Join("|", newProj.CriticalPath.ToArray) + ";" + countA.ToString + ";" + calcNeighbourhoodProc.ToString.Replace(".", ",") + ";" + calcMPM.ToString.Replace(".", ",") + ";" + calcHGARandom.ToString.Replace(".", ",") + ";" + calcHGAPeakCrossover.ToString.Replace(".", ",") + ";" + calcTime.ToString.Replace(".", ",") + ";" + CInt(listMutations.First.Value.Fitness).ToString + ";" + mutationOptSpan.ToString + ";" + projectOptSpan.ToString + ";" + CInt(listNeighbours.Last.Value.Fitness).ToString + ";" + optimumUB.ToString + ";;" + bNoRes.ToString + ";" + bToEndOfDay.ToString + ";" + myconst.PlanedToString(listMutations.First.Value).ToString()
+            sMessage = sCode + ";" + k + ";" + duration_par.ToString + ";" + alpha.ToString + ";" + gamma.ToString + ";" + newProj.MPMTime.ToString + ";" + optimumUB.ToString + ";" + ProjectLength.ToString + ";" + String.Join("|", newProj.CriticalPath.ToArray) + ";" + countA.ToString + ";" + calcNeighbourhoodProc.ToString.Replace(".", ",") + ";" + calcMPM.ToString.Replace(".", ",") + ";" + calcHGARandom.ToString.Replace(".", ",") + ";" + calcHGAPeakCrossover.ToString.Replace(".", ",") + ";" + calcTime.ToString.Replace(".", ",") + ";" + CInt(listMutations.First.Value.Fitness).ToString + ";" + mutationOptSpan.ToString + ";" + projectOptSpan.ToString + ";" + CInt(listNeighbours.Last.Value.Fitness).ToString + ";" + optimumUB.ToString + ";;" + bNoRes.ToString + ";" + bToEndOfDay.ToString + ";" + myconst.PlanedToString(listMutations.First.Value).ToString()
             sw.WriteLine(sMessage)
             If bMesure Then
                 Dim bWriteDia As Boolean = False
@@ -1100,8 +1052,7 @@ Public Class clsTaskLib
     ''' </summary>
     Public Function CalcJ30Single(maxSchedule As Integer) As Boolean
         Try
-            Dim sassFile As String = "j1206_6.sm"
-            Dim sFile As String = My.Application.Info.DirectoryPath + "\INPUT\J120.sm\" + sassFile
+            Dim sFile As String = My.Application.Info.DirectoryPath + "\INPUT\J120.sm\j1206_6.sm"
             _Calc(sFile, Now, clsPSPLIB.eJType.Jobs120, maxSchedule)
             Return True
         Catch ex As Exception
@@ -1112,11 +1063,9 @@ Public Class clsTaskLib
     Private Function _CalcAll_Parallel(maxSchedule As Integer, type As clsPSPLIB.eJType, Optional sample As Boolean = False) As Double()
         Try
             Dim runAvgX As Double = 0.0
-            Dim runSD As Double = 0.0
 
             Dim runningAverageY As Double = 0.0
             Dim runAvgZ As Double = 0.0
-            Dim mathsObj As New Maths
             Dim id As Integer = 0
             Dim dStart As Date = Now
 
@@ -1154,11 +1103,9 @@ Public Class clsTaskLib
     Private Function _CalcAll(maxSchedule As Integer, type As clsPSPLIB.eJType, Optional sample As Boolean = False, Optional startat As Integer = 0) As Double()
         Try
             Dim runAvgX As Double = 0.0
-            Dim runSD As Double = 0.0
 
             Dim runningAverageY As Double = 0.0
             Dim runAvgZ As Double = 0.0
-            Dim mathsObj As New Maths
             Dim id As Integer = 0
             Dim dStart As Date = Now
 
@@ -1274,12 +1221,6 @@ Public Class clsTaskLib
     ''' </summary>
     Public Function CalcDemoTask() As Boolean
         Try
-            Dim orgTime As Date
-            Dim orgStartTime As Date
-            Dim hg As New HashSet(Of Integer)
-
-            orgTime = Now
-            Dim orgProjTime As Integer
 
             Dim ts As Dictionary(Of Integer, clsTask)
 
@@ -1290,12 +1231,7 @@ Public Class clsTaskLib
 
             Dim MPM As New MpmAnalyzer
 
-            Dim total As New TimeSpan
-
             MPM.AnaylseTasks(New Dictionary(Of Integer, clsTask)(ts), ts, 0, newProj)
-
-            total = New TimeSpan
-            total = Now - orgTime
 
             Return True
         Catch ex As Exception
