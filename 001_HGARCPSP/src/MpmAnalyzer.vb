@@ -12,7 +12,7 @@ Public Class MpmAnalyzer
     ''' <summary>
     ''' Arbeitet rekursiv eine Liste von Vorgänge ab
     ''' </summary>
-    Public Function AnaylseTasks(ByRef working As Dictionary(Of Integer, clsTask), ByRef ht As Dictionary(Of Integer, clsTask), parent As Integer, ByRef projectInfo As clsProject)
+    Public Function AnalyseTasks(ByRef working As Dictionary(Of Integer, clsTask), ByRef ht As Dictionary(Of Integer, clsTask), parent As Integer, ByRef projectInfo As clsProject)
         Try
             While working.Count > 0
                 Dim children As Dictionary(Of Integer, clsTask) = GetTaskByParent(ht, parent, working)
@@ -30,7 +30,7 @@ Public Class MpmAnalyzer
 
                 For Each ctask As clsTask In children.Values
                     Dim task = ht(ctask.Key)
-                    If AnaylseTasks(working, ht, task.Key, projectInfo) Then
+                    If AnalyseTasks(working, ht, task.Key, projectInfo) Then
                         ' The backward pass starts from the first task whose recursion returns
                         ' True, once working is empty; ProjectCalculated is never reset, so it
                         ' runs once per analyzer instance.
@@ -106,7 +106,7 @@ Public Class MpmAnalyzer
                 If temptask.EarliestFinish = 0 AndAlso temptask.Duration > 0 Then
                     For Each ptask As String In temptask.Predecessors
 
-                        AnaylseTasks(working, ht, ptask, projInfo)
+                        AnalyseTasks(working, ht, ptask, projInfo)
                     Next
 
                 End If

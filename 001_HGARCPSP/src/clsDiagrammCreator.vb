@@ -54,31 +54,31 @@ Public Class clsDiagrammCreator
             For z As Integer = 0 To projInfo.RenewableResources.Keys.Count - 1
                 ressources(z) = projInfo.RenewableResources.Keys(z)
             Next
-            Dim css As New Text.StringBuilder("<html>")
-            css.Append("<head>")
-            css.Append(GenerateCss(projInfo.TasksA.Count))
-            css.Append("</head>")
-            css.Append("<body>")
+            Dim html As New Text.StringBuilder("<html>")
+            html.Append("<head>")
+            html.Append(GenerateCss(projInfo.TasksA.Count))
+            html.Append("</head>")
+            html.Append("<body>")
             'add legend
-            css.Append("<div>")
-            css.Append(GenerateLegend(projInfo.TasksA, projInfo))
-            css.Append("</div>")
-            css.Append("<br/>")
+            html.Append("<div>")
+            html.Append(GenerateLegend(projInfo.TasksA, projInfo))
+            html.Append("</div>")
+            html.Append("<br/>")
             Dim resCount As Integer = 0
             ' diagramm holds one grid per resource, in the same order as the RenewableResources
             ' keys; a grid beyond the key count makes ressources(resCount) throw.
             For Each d As Integer()() In diagramm
-                css.Append("<div class='break'>")
-                css.Append(DiagrammToHtml(d, projInfo, mover).ToString)
-                css.Append("</div>")
-                css.Append("<p>")
-                css.Append(ressources(resCount))
-                css.Append("</p>")
+                html.Append("<div class='break'>")
+                html.Append(DiagrammToHtml(d, projInfo, mover).ToString)
+                html.Append("</div>")
+                html.Append("<p>")
+                html.Append(ressources(resCount))
+                html.Append("</p>")
                 resCount += 1
             Next
-            css.Append("</body>")
-            css.Append("</html>")
-            Return css.ToString
+            html.Append("</body>")
+            html.Append("</html>")
+            Return html.ToString
         Catch ex As Exception
             Throw
         End Try
@@ -123,11 +123,11 @@ Public Class clsDiagrammCreator
                 ' Red and blue are random; multiplying by 300 and capping at 255 makes roughly 15%
                 ' of draws saturate. Green follows the key, e.g. key 7 gives 70, and every key
                 ' from 26 up gets 255.
-                col = Color.FromArgb(CInt(Math.Min(CInt(Rnd() * 300), 255)),
+                col = Color.FromArgb(Math.Min(CInt(Rnd() * 300), 255),
                              Math.Min(key * 10, 255),
-                             CInt(Math.Min(CInt(Rnd() * 300), 255)))
-                myconst.colors.Add(key, ColorTranslator.ToHtml(col).ToString)
-                Return ColorTranslator.ToHtml(col).ToString
+                             Math.Min(CInt(Rnd() * 300), 255))
+                myconst.colors.Add(key, ColorTranslator.ToHtml(col))
+                Return ColorTranslator.ToHtml(col)
             End If
         Catch ex As Exception
             Throw
@@ -147,18 +147,18 @@ Public Class clsDiagrammCreator
             Dim legendHeader As String() = {"Key", "Duration", "Pre", "Resource",
                                     "MPM-FAZ", "MPM-FEZ", "MPM-SAZ", "MPM-SEZ", "MPM-Puffer",
                                     "FAZ", "FEZ", "SAZ", "SEZ", "Puffer", "PlanedAt"}
-            Dim css As New Text.StringBuilder("<table border=1>")
-            css.Append("<tr>")
+            Dim html As New Text.StringBuilder("<table border=1>")
+            html.Append("<tr>")
             For Each txt As String In legendHeader
-                css.Append("<td>")
-                css.Append(txt)
-                css.Append("</td>")
+                html.Append("<td>")
+                html.Append(txt)
+                html.Append("</td>")
             Next
-            css.Append("</tr>")
+            html.Append("</tr>")
             Dim legendContent As String()
             For Each tsk As clsTask In tasks
                 With tsk
-                    css.Append("<tr>")
+                    html.Append("<tr>")
                     ' The order here must match legendHeader, one value per header column.
                     legendContent = {.Key.ToString, CStr(.Duration),
                                      myconst.ListToString(.Predecessors), myconst.DicToString(.RenewableResources, "|"),
@@ -169,58 +169,58 @@ Public Class clsDiagrammCreator
                     For Each txt As String In legendContent
                         ' Only the Key cell carries the task's color class, so the table doubles
                         ' as a color legend for the charts.
-                        css.Append(String.Format("<td {0}>", If(cnt > 0, "", String.Format("class='itm{0}'", tsk.Key))))
-                        css.Append(txt)
-                        css.Append("</td>")
+                        html.Append(String.Format("<td {0}>", If(cnt > 0, "", String.Format("class='itm{0}'", tsk.Key))))
+                        html.Append(txt)
+                        html.Append("</td>")
                         cnt += 1
                     Next
-                    css.Append("</tr>")
+                    html.Append("</tr>")
                 End With
             Next
-            css.Append("</table>")
-            css.Append("</br>")
-            css.Append("<table>")
-            Dim mappe1header As String() = {"MPM", "Fitness", "CriticalPath", "Resources", "Activity List"}
-            css.Append("<tr>")
-            For Each txt As String In mappe1header
-                css.Append("<td class='itm0'>")
-                css.Append(txt)
-                css.Append("</td>")
+            html.Append("</table>")
+            html.Append("</br>")
+            html.Append("<table>")
+            Dim projectHeader As String() = {"MPM", "Fitness", "CriticalPath", "Resources", "Activity List"}
+            html.Append("<tr>")
+            For Each txt As String In projectHeader
+                html.Append("<td class='itm0'>")
+                html.Append(txt)
+                html.Append("</td>")
             Next
-            css.Append("</tr>")
+            html.Append("</tr>")
 
-            css.Append("<tr>")
+            html.Append("<tr>")
             With projInfo
-                Dim mapped1row As String() = {CStr(.MPMTime), CStr(.Fitness), Join(.CriticalPath.ToArray, "|"),
-                                              myconst.DicToString(.RenewableResources, "|"), myconst.ListToString(.ActivtyList)}
-                For Each txt As String In mapped1row
-                    css.Append("<td class='itm0'>")
-                    css.Append(txt)
-                    css.Append("</td>")
+                Dim projectRow As String() = {CStr(.MPMTime), CStr(.Fitness), Join(.CriticalPath.ToArray, "|"),
+                                              myconst.DicToString(.RenewableResources, "|"), myconst.ListToString(.ActivityList)}
+                For Each txt As String In projectRow
+                    html.Append("<td class='itm0'>")
+                    html.Append(txt)
+                    html.Append("</td>")
                 Next
             End With
-            css.Append("</tr>")
+            html.Append("</tr>")
 
 
-            css.Append("</table>")
-            Return css.ToString
+            html.Append("</table>")
+            Return html.ToString
         Catch ex As Exception
             Throw
         End Try
 
 
     End Function
-    Private Function GetActityJQ(ByVal projInfo As clsProject) As String
+    Private Function GetActivityJQ(ByVal projInfo As clsProject) As String
         Try
             Dim js As New Text.StringBuilder("<script> function Animate(){")
 
             'begin
             js.Append(" $('div').hide();$('.itm0').show();")
-            Dim maxP As Integer = projInfo.ActivtyList.Count - 1
+            Dim maxP As Integer = projInfo.ActivityList.Count - 1
             Dim numP As Integer = 0
             ' Opens one fadeIn per activity, each nested in the callback of the previous one, so
             ' tasks appear one after another in activity list order.
-            For Each p In projInfo.ActivtyList
+            For Each p In projInfo.ActivityList
 
                 js.Append(String.Format("$('.itm{0}').fadeIn(800 ", p))
                 If numP < maxP Then
@@ -233,7 +233,7 @@ Public Class clsDiagrammCreator
             ' also closes its callback with "}". Example for activity list 3,1:
             ' "$('.itm3').fadeIn(800 , function() {$('.itm1').fadeIn(800 );});". An empty list
             ' yields only the hide/show step.
-            For Each p In projInfo.ActivtyList
+            For Each p In projInfo.ActivityList
                 js.Append(");")
                 If numP < maxP Then
                     js.Append("}")
@@ -279,7 +279,7 @@ Public Class clsDiagrammCreator
                     ' Fitness + mover entries, because x + mover is read up to Fitness - 1 +
                     ' mover.
                     If diagram(y)(x + mover) > 0 Then              'Task ID for this point founded
-                        r = diagram(y)(x + mover).ToString
+                        r = diagram(y)(x + mover)
                         ' The key is used as a list index, so TasksA must hold each task at the
                         ' position equal to its key.
                         With projInfo.TasksA(r)

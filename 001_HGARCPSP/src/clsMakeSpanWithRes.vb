@@ -38,17 +38,17 @@ Public Class clsMakeSpanWithRes
             For Each act In actList
                 Dim actTask = projInfo.TasksA(act)
 
-                ' Despite its name this holds the earliest start: the task's own EarliestStart,
+                ' The task's own EarliestStart,
                 ' raised to each predecessor's finish, e.g. planned at 3 with duration 4 gives 7.
-                Dim earliestEnd = actTask.EarliestStart
+                Dim earliestStart = actTask.EarliestStart
 
                 'FAZ-Zeit berechnen
-                For Each predecesor In actTask.Predecessors
+                For Each predecessor In actTask.Predecessors
                     ' Predecessor 0 is the project start and has no finish to wait for.
-                    If predecesor > 0 Then
-                        Dim predTask = projInfo.TasksA(predecesor)
+                    If predecessor > 0 Then
+                        Dim predTask = projInfo.TasksA(predecessor)
                         Dim minFaz = predTask.PlanedAt + predTask.Duration
-                        earliestEnd = Math.Max(earliestEnd, minFaz)
+                        earliestStart = Math.Max(earliestStart, minFaz)
                     End If
                 Next
 
@@ -58,12 +58,12 @@ Public Class clsMakeSpanWithRes
                 Dim res = res_hash(act)
 
                 ' Check the resources
-                Dim delta = ResourceContraintCalc(projInfo, justify, res, earliestEnd, duration, actTask.Key, scheduleInfos.maxres, scheduleInfos.actMaxResource, scheduleInfos.actPeakResource, Nothing, scheduleInfos.odiagram)
+                Dim delta = ResourceConstraintCalc(projInfo, justify, res, earliestStart, duration, actTask.Key, scheduleInfos.maxres, scheduleInfos.actMaxResource, scheduleInfos.actPeakResource, Nothing, scheduleInfos.odiagram)
 
 
                 ' Finish is start plus shift plus duration, e.g. 7 + 2 + 3 = 12; the largest
                 ' finish is the makespan.
-                c_eoj = Math.Max(c_eoj, (earliestEnd + delta + duration))
+                c_eoj = Math.Max(c_eoj, (earliestStart + delta + duration))
             Next
             ' Cmax 
             projInfo.PeakResource = scheduleInfos.actPeakResource
@@ -150,7 +150,7 @@ Public Class clsMakeSpanWithRes
     ''' <param name="taskList">Aktuell eingeplante Vorgänge</param>
     ''' <param name="oDiagramm">Vektor aus Array für die Ganzzeit-Periode (IST-Liste für die cost Funktion)</param>
     ''' <returns>Verzug gegenüber dem frühesten Starttermin</returns>
-    Public Function ResourceContraintCalc(ByRef projInfo As clsProject, _
+    Public Function ResourceConstraintCalc(ByRef projInfo As clsProject, _
                                           justify As eDirection, _
                                           resource As Integer(), _
                                           faz As Integer, _

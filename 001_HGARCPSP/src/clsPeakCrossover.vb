@@ -14,23 +14,23 @@ Public Class clsPeakCrossover
     ''' list is extended and returned. With detectClones, the IsClone result against cloneList
     ''' decides whether each one is added.
     ''' </summary>
-    Public Function Crossover(ByRef projList As List(Of KeyValuePair(Of Single, clsProject)), ByRef pairList As Dictionary(Of Integer, clsProjectPair), ByVal lTreshold As Single, ByVal uTreshold As Single, ByRef res_hash As Dictionary(Of Integer, Integer()), ByRef cloneList As HashSet(Of Integer)) As List(Of KeyValuePair(Of Single, clsProject))
+    Public Function Crossover(ByRef projList As List(Of KeyValuePair(Of Single, clsProject)), ByRef pairList As Dictionary(Of Integer, clsProjectPair), ByVal lThreshold As Single, ByVal uThreshold As Single, ByRef res_hash As Dictionary(Of Integer, Integer()), ByRef cloneList As HashSet(Of Integer)) As List(Of KeyValuePair(Of Single, clsProject))
         Try
             For Each pair As clsProjectPair In pairList.Values
-                Dim treshold As Decimal = 0
-                Dim childs As HashSet(Of clsProjectPair) = GenerateChilds(pair, treshold, res_hash, lTreshold, uTreshold, cloneList)
+                Dim threshold As Decimal = 0
+                Dim childs As HashSet(Of clsProjectPair) = GenerateChilds(pair, threshold, res_hash, lThreshold, uThreshold, cloneList)
 
                 For Each p As clsProjectPair In childs
                     Dim addValids As Boolean = True
                     If (detectClones) Then
-                        addValids = IsClone(cloneList, p.father.ActivtyList)
+                        addValids = IsClone(cloneList, p.father.ActivityList)
                     End If
                     If (addValids) Then
                         projList.Add(New KeyValuePair(Of Single, clsProject)(p.father.Fitness, p.father))
                     End If
                     addValids = True
                     If (detectClones) Then
-                        addValids = IsClone(cloneList, p.mother.ActivtyList)
+                        addValids = IsClone(cloneList, p.mother.ActivityList)
                     End If
                     If (addValids) Then
                         projList.Add(New KeyValuePair(Of Single, clsProject)(p.mother.Fitness, p.mother))
@@ -44,16 +44,16 @@ Public Class clsPeakCrossover
     End Function
 
     ''' <summary>
-    ''' Schedules the list left-justified, stores the makespan as Fitness, replaces ActivtyList with
+    ''' Schedules the list left-justified, stores the makespan as Fitness, replaces ActivityList with
     ''' GetAL of the new schedule and refreshes PlanedTimes.
     ''' </summary>
     Private Function _ALtoSCH(ByVal al As HashSet(Of Integer), ByRef proj As clsProject, ByRef res_hash As Dictionary(Of Integer, Integer())) As Integer
         Try
-            Dim ress As Dictionary(Of String, Integer()()) = New Dictionary(Of String, Integer()())
-            Dim activctyCalcer As clsMakeSpanWithRes = New clsMakeSpanWithRes
-            Dim mk As Integer = activctyCalcer.CalcMakeSpan(al, proj, ress, res_hash, clsMakeSpanWithRes.eDirection.Left, False)
+            Dim diagrams As Dictionary(Of String, Integer()()) = New Dictionary(Of String, Integer()())
+            Dim makeSpanCalc As clsMakeSpanWithRes = New clsMakeSpanWithRes
+            Dim mk As Integer = makeSpanCalc.CalcMakeSpan(al, proj, diagrams, res_hash, clsMakeSpanWithRes.eDirection.Left, False)
             proj.Fitness = mk
-            proj.ActivtyList = GetAL(proj)
+            proj.ActivityList = GetAL(proj)
             If check Then
                 SuccessorValidation(proj)
                 ResourceValidation(proj)
@@ -190,7 +190,7 @@ Public Class clsPeakCrossover
         End Try
     End Function
 
-    Private Function GenerateChilds(ByVal pair As clsProjectPair, ByVal treshold As Decimal, ByVal res_hash As Dictionary(Of Integer, Integer()), ByVal lTreshold As Single, ByVal uTreshold As Single, ByRef clonelist As HashSet(Of Integer)) As HashSet(Of clsProjectPair)
+    Private Function GenerateChilds(ByVal pair As clsProjectPair, ByVal threshold As Decimal, ByVal res_hash As Dictionary(Of Integer, Integer()), ByVal lThreshold As Single, ByVal uThreshold As Single, ByRef clonelist As HashSet(Of Integer)) As HashSet(Of clsProjectPair)
         Try
             Dim children As HashSet(Of clsProjectPair) = New HashSet(Of clsProjectPair)
             Dim father As clsProject = pair.father.Clone(True, False)
@@ -212,13 +212,13 @@ Public Class clsPeakCrossover
                 ElseIf peakFangWang Then
                     peaks = GetPeaksFangWang(BaseParent)
                 Else
-                    peaks = GetPeaks(BaseParent, 0, lTreshold, uTreshold, peakSumVal)
+                    peaks = GetPeaks(BaseParent, 0, lThreshold, uThreshold, peakSumVal)
                 End If
                 Dim peakCount As Integer = 0
                 Dim Child As clsProject = Nothing
                 Dim otherList As HashSet(Of Integer) = New HashSet(Of Integer)
                 ' Copy, because tasks are removed from otherList while the child is built.
-                OtherParent.ActivtyList.ToList.ForEach(Sub(item) otherList.Add(item))
+                OtherParent.ActivityList.ToList.ForEach(Sub(item) otherList.Add(item))
                 Dim peakStart As Integer
                 Dim newPeakStart As Integer
                 Dim passed As HashSet(Of Integer)
@@ -297,13 +297,13 @@ Public Class clsPeakCrossover
                     ' The son is written into the father clone and the daughter into the mother
                     ' clone, both made before the loop.
                     Child = If(x = eChild.Son, father, mother)
-                    Child.ActivtyList = lst
+                    Child.ActivityList = lst
                 Else
                     ' Without peaks the child is a copy of the other parent; if no swap happens
                     ' below, this fitness is kept as it is.
                     mk = OtherParent.Fitness
                     Child = OtherParent.Clone(False, False)
-                    lst = Child.ActivtyList
+                    lst = Child.ActivityList
                 End If
                 Child.Peaks = peaks.Count
                 If (randomType = 1 AndAlso randInit) Then Randomize()
@@ -359,7 +359,7 @@ Public Class clsPeakCrossover
                     For i As Integer = 0 To l.Count - 1
                         lst.Add(l(i))
                     Next
-                    Child.ActivtyList = lst
+                    Child.ActivityList = lst
                     mk = _ALtoSCH(lst, Child, res_hash)
                 End If
 
@@ -390,10 +390,10 @@ Public Class clsPeakCrossover
                     Dim RightLst As HashSet(Of Integer)
                     If justifyEx Then
                         RightCloned.GenerationType += "_RightJustifiedEx"
-                        RightLst = calcer.Justify_Valls_byEx(RightCloned, clsRegretCalc.eJustifyDirection.right, New Dictionary(Of String, Integer()()), res_hash)
+                        RightLst = calcer.Justify_Valls_byEx(RightCloned, clsRegretCalc.eJustifyDirection.Right, New Dictionary(Of String, Integer()()), res_hash)
                     Else
                         RightCloned.GenerationType += "_RightJustified"
-                        RightLst = calcer.Justify_Valls(RightCloned, clsRegretCalc.eJustifyDirection.right, New Dictionary(Of String, Integer()()), res_hash)
+                        RightLst = calcer.Justify_Valls(RightCloned, clsRegretCalc.eJustifyDirection.Right, New Dictionary(Of String, Integer()()), res_hash)
                     End If
 
                     Dim LeftCloned As clsProject
@@ -401,7 +401,7 @@ Public Class clsPeakCrossover
                     ' value left-justifies the right-justified copy.
                     If (justifyLeftType = 1) Then
                         LeftCloned = Child.Clone(True, False)
-                        LeftCloned.ActivtyList = New HashSet(Of Integer)
+                        LeftCloned.ActivityList = New HashSet(Of Integer)
                         _ALtoSCH(RightLst, LeftCloned, res_hash)
                         LeftCloned.GenerationType += "_LeftJustified" + If(justifyEx, "Ex", "")
                     Else
@@ -409,10 +409,10 @@ Public Class clsPeakCrossover
                         Dim LstLeftAL As HashSet(Of Integer)
                         If justifyEx Then
                             LeftCloned.GenerationType += "_LeftJustifiedEx"
-                            LstLeftAL = calcer.Justify_Valls_byEx(LeftCloned, clsRegretCalc.eJustifyDirection.left, New Dictionary(Of String, Integer()()), res_hash)
+                            LstLeftAL = calcer.Justify_Valls_byEx(LeftCloned, clsRegretCalc.eJustifyDirection.Left, New Dictionary(Of String, Integer()()), res_hash)
                         Else
                             LeftCloned.GenerationType += "_LeftJustified"
-                            LstLeftAL = calcer.Justify_Valls(LeftCloned, clsRegretCalc.eJustifyDirection.left, New Dictionary(Of String, Integer()()), res_hash)
+                            LstLeftAL = calcer.Justify_Valls(LeftCloned, clsRegretCalc.eJustifyDirection.Left, New Dictionary(Of String, Integer()()), res_hash)
                         End If
                         mk = LeftCloned.TasksA.Last.PlanedAt
                     End If
@@ -476,7 +476,7 @@ Public Class clsPeakCrossover
                     Dim MPM As Integer = parent.Fitness / parent.MPMTime
                     ' VB's / gives a Double that is rounded to even on assignment, so 47
                     ' activities give 45 / 30 = 1.5, rounded to 2 windows.
-                    Dim PeakCnt As Integer = (parent.ActivtyList.Count - 2) / 30
+                    Dim PeakCnt As Integer = (parent.ActivityList.Count - 2) / 30
                     ReDim peakRanges(PeakCnt - 1)
                     ' The base window is scaled down by the number of windows. Each later window
                     ' is shifted by LenPart, which starts at Fitness / PeakCnt and takes a random
@@ -525,7 +525,7 @@ Public Class clsPeakCrossover
                 End While
                 Dim peak As HashSet(Of Integer) = New HashSet(Of Integer)
                 For st As Integer = testSt To aTime - 1
-                    For Each tmp As Integer In parent.ActivtyList
+                    For Each tmp As Integer In parent.ActivityList
                         If Not activities.Contains(tmp) Then
                             Dim curTask As clsTask = parent.TasksA(tmp)
                             Dim curKey As Integer = curTask.Key
@@ -593,7 +593,7 @@ Public Class clsPeakCrossover
             End While
             Dim peak As HashSet(Of Integer) = New HashSet(Of Integer)
             For st As Integer = bestPos To bestPos + ptLen - 1
-                For Each tmp As Integer In parent.ActivtyList
+                For Each tmp As Integer In parent.ActivityList
                     Dim curTask As clsTask = parent.TasksA(tmp)
                     Dim curKey As Integer = curTask.Key
                     If st >= curTask.PlanedAt And st < curTask.PlanedAt + curTask.Duration Then
@@ -611,10 +611,10 @@ Public Class clsPeakCrossover
     End Function
     ''' <summary>
     ''' Splits the schedule into runs of consecutive periods whose average load is at or above a
-    ''' random threshold between lTreshold and uTreshold. Each run becomes one peak holding the
+    ''' random threshold between lThreshold and uThreshold. Each run becomes one peak holding the
     ''' tasks active in it. allPs returns the summed load divided by Fitness - 1.
     ''' </summary>
-    Private Function GetPeaks(ByVal parent As clsProject, ByVal treshold As Decimal, ByVal lTreshold As Single, ByVal uTreshold As Single, ByRef allPs As Single) As HashSet(Of HashSet(Of Integer))
+    Private Function GetPeaks(ByVal parent As clsProject, ByVal threshold As Decimal, ByVal lThreshold As Single, ByVal uThreshold As Single, ByRef allPs As Single) As HashSet(Of HashSet(Of Integer))
         Try
             Dim result As HashSet(Of HashSet(Of Integer)) = New HashSet(Of HashSet(Of Integer))
             'average_availability = summe(summe(availability(i)) / anzahl ressourcen) / Zeitraum
@@ -643,9 +643,9 @@ Public Class clsPeakCrossover
                 sumAll += sumAa
                 ' The threshold is drawn anew for every period, so the same load may count as a
                 ' peak in one period and not in the next.
-                treshold = Zufallszahl(lTreshold, uTreshold)
-                If (sumAa >= treshold) Then
-                    For Each tmp As Integer In parent.ActivtyList
+                threshold = Zufallszahl(lThreshold, uThreshold)
+                If (sumAa >= threshold) Then
+                    For Each tmp As Integer In parent.ActivityList
                         Dim curTask As clsTask = parent.TasksA(tmp)
                         Dim curKey As Integer = curTask.Key
                         ' activities keeps a task in at most one peak, even if it runs through

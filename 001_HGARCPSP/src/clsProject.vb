@@ -26,7 +26,7 @@ Public Class clsProject
     Public Fitness As Single
     Public BiasedFitness As Single
     Public MaxDistance As Single
-    Public ActivtyList As HashSet(Of Integer)
+    Public ActivityList As HashSet(Of Integer)
     Public PeakSum As Single
     Public PeakResource As Integer()() '(Time,Resource)
     Public Diagramm As Integer()()() '(Activity,Time,Resource)
@@ -67,9 +67,9 @@ Public Class clsProject
         End If
         ' al_r gives the clone an empty activity list whatever the source holds.
         If al_r = True Then
-            aClone.ActivtyList = New HashSet(Of Integer)
-        ElseIf Not ActivtyList Is Nothing Then
-            aClone.ActivtyList = myconst.CloneHashSet(Of Integer)(ActivtyList)
+            aClone.ActivityList = New HashSet(Of Integer)
+        ElseIf Not ActivityList Is Nothing Then
+            aClone.ActivityList = myconst.CloneHashSet(Of Integer)(ActivityList)
         End If
         ' Array.Clone copies only the outer array, so inner rows stay shared with the source and
         ' writes to them show in both.

@@ -98,7 +98,7 @@ Public Class clsRegretCalc
     ''' first position where the task's demand fits under maxres in every resource. For Left that
     ''' position is a start; for Right it is a finish.
     ''' </summary>
-    Private Function PossibleResourceContraintCalc(ByVal justify As eJustifyDirection, ByVal resource As Integer(), ByVal sez As Integer, ByVal dur As Integer, ByVal tasknr As Integer,
+    Private Function PossibleResourceConstraintCalc(ByVal justify As eJustifyDirection, ByVal resource As Integer(), ByVal sez As Integer, ByVal dur As Integer, ByVal tasknr As Integer,
                                                    ByVal maxres As Integer(), ByVal actMaxResource()() As Integer, ByVal actPeakResource()() As Integer,
                                                    ByRef oDiagramm As Integer()()()) As Integer
         Try
@@ -276,7 +276,7 @@ Public Class clsRegretCalc
                 DePlanResource(tmptask.PlanedAt, res, tmpdur, j, pro1.actMaxResource, pro1.actPeakResource, pro1.odiagram, justify)
 
                 Dim test As Integer
-                test = PossibleResourceContraintCalc(justify, res, send, tmpdur, j, pro1.maxres, pro1.actMaxResource, pro1.actPeakResource, pro1.odiagram)
+                test = PossibleResourceConstraintCalc(justify, res, send, tmpdur, j, pro1.maxres, pro1.actMaxResource, pro1.actPeakResource, pro1.odiagram)
                 ' For Right the search returns the finish, so the duration is subtracted to get
                 ' the start.
                 proj.TasksA(j).PlanedAt = test - If(justify = eJustifyDirection.Right, tmpdur, 0)
@@ -311,14 +311,14 @@ Public Class clsRegretCalc
             ' Makespan is taken as the start of the last element.
             proj.Fitness = proj.TasksA.Last.PlanedAt
             proj.PeakResource = pro1.actPeakResource
-            proj.ActivtyList = GetAL(proj)
+            proj.ActivityList = GetAL(proj)
 
             If myconst.check Then
                 SuccessorValidation(proj)
                 ResourceValidation(proj)
             End If
 
-            Return proj.ActivtyList
+            Return proj.ActivityList
         Catch ex As Exception
             Throw
         End Try
@@ -383,7 +383,7 @@ Public Class clsRegretCalc
 
                 ' There is no DePlanResource call here, unlike Justify_Valls_byEx_1, so a task's
                 ' earlier slot is never subtracted before its new position is searched.
-                test = PossibleResourceContraintCalc(justify, res, send, tmpdur, j, pro1.maxres, pro1.actMaxResource, pro1.actPeakResource, pro1.odiagram)
+                test = PossibleResourceConstraintCalc(justify, res, send, tmpdur, j, pro1.maxres, pro1.actMaxResource, pro1.actPeakResource, pro1.odiagram)
                 proj.TasksA(j).PlanedAt = test - If(justify = eJustifyDirection.Right, tmpdur, 0)
 
                 PlanResource(proj.TasksA(j).PlanedAt, res, tmpdur, j, pro1.actMaxResource, pro1.actPeakResource, pro1.odiagram, justify)
@@ -411,14 +411,14 @@ Public Class clsRegretCalc
             proj.Fitness = proj.TasksA.Last.PlanedAt
 
             proj.PeakResource = pro1.actPeakResource
-            proj.ActivtyList = GetAL(proj)
+            proj.ActivityList = GetAL(proj)
 
             If myconst.check Then
                 SuccessorValidation(proj)
                 ResourceValidation(proj)
             End If
 
-            Return proj.ActivtyList
+            Return proj.ActivityList
         Catch ex As Exception
             Throw
         End Try
@@ -449,22 +449,22 @@ Public Class clsRegretCalc
             Dim act_task = If(justify = eJustifyDirection.Right, proj.TasksA.Last, proj.TasksA.First)
             Dim readyList As New HashSet(Of Integer)
 
-            Dim quere As New HashSet(Of Integer)
+            Dim frontier As New HashSet(Of Integer)
 
             list.Add(act_task.Key)
-            quere.Add(act_task.Key)
+            frontier.Add(act_task.Key)
             Dim dauer As Integer = CInt(proj.Fitness)
 
-            Dim holyes = 0
+            Dim rightOffset = 0
 
             If justify = eJustifyDirection.Right Then
                 ' Every time is raised by 50 so backward searches in Right mode have room before
                 ' index 0. The final shift to time 0 removes the offset.
-                holyes = 50
+                rightOffset = 50
                 proj.TasksA(1).PlanedAt = proj.TasksA.First.PlanedAt
                 For dach = 0 To proj.TasksA.Count - 1
-                    Dim holytask = proj.TasksA(dach)
-                    holytask.PlanedAt += holyes
+                    Dim shiftedTask = proj.TasksA(dach)
+                    shiftedTask.PlanedAt += rightOffset
                 Next
             End If
 
@@ -472,7 +472,7 @@ Public Class clsRegretCalc
             ' when only act_ls is left.
             While list.Count <> count_tasks
 
-                For Each iTask In quere
+                For Each iTask In frontier
 
                     Dim actTask = proj.TasksA(iTask)
 
@@ -567,7 +567,7 @@ Public Class clsRegretCalc
 
                     End Select
 
-                    maxsezmax = PossibleResourceContraintCalc(justify, PriorMaxRes, maxsendmax, PriorMaxDur, PriorMaxTask.Key, ProjInfo.maxres, ProjInfo.actMaxResource, ProjInfo.actPeakResource, ProjInfo.odiagram)
+                    maxsezmax = PossibleResourceConstraintCalc(justify, PriorMaxRes, maxsendmax, PriorMaxDur, PriorMaxTask.Key, ProjInfo.maxres, ProjInfo.actMaxResource, ProjInfo.actPeakResource, ProjInfo.odiagram)
 
                     ' Left keeps the smallest feasible start and Right the largest feasible
                     ' finish. Because the comparison is strict, a Left start of 1000 or more is
@@ -623,25 +623,25 @@ Public Class clsRegretCalc
                     proj.TasksA(maxmaxnode).PlanedAt = maxmaxsez - If(justify = eJustifyDirection.Right, maxmaxdur, 0)
                     readyList.Remove(maxmaxnode)
 
-                    Dim newlist = New HashSet(Of Integer)(quere)
+                    Dim newlist = New HashSet(Of Integer)(frontier)
 
                     ' Every scheduled activity whose successors (Left) or predecessors (Right) are
                     ' all listed is dropped from the frontier, and the new one is added
-                    ' afterwards. The loop walks a copy because quere changes inside it.
+                    ' afterwards. The loop walks a copy because frontier changes inside it.
                     For Each task In newlist
                         Dim checkless As Boolean = True
                         Dim tobechecked = If(justify = eJustifyDirection.Left, proj.TasksA(task).Post, proj.TasksA(task).Predecessors)
-                        For Each pofapre In tobechecked
-                            If Not list.Contains(pofapre) Then
+                        For Each linked In tobechecked
+                            If Not list.Contains(linked) Then
                                 checkless = False
                                 Exit For
                             End If
                         Next
                         If checkless Then
-                            quere.Remove(task)
+                            frontier.Remove(task)
                         End If
                     Next
-                    quere.Add(maxmaxnode)
+                    frontier.Add(maxmaxnode)
 
                 Else
                     Throw New Exception("nothing to plan")
@@ -652,25 +652,25 @@ Public Class clsRegretCalc
             proj.Diagramm = ProjInfo.odiagram
 
             If justify = eJustifyDirection.Right Then
-                proj.ActivtyList = New HashSet(Of Integer)
+                proj.ActivityList = New HashSet(Of Integer)
 
                 ' Right mode listed activities from the end backward, so reading list from its
                 ' last element gives a start-to-end order.
                 For i = count_tasks - 1 To 0 Step -1
-                    proj.ActivtyList.Add(list.ElementAt(i))
+                    proj.ActivityList.Add(list.ElementAt(i))
                 Next
 
-                list = proj.ActivtyList
+                list = proj.ActivityList
 
-                Dim dursignlminimal As Integer = 1000
+                Dim firstStart As Integer = 1000
 
                 ' The source's start becomes the earliest start among its successors. Element 1
                 ' then copies it, and all times shift so it is 0.
-                For Each tt4 In proj.TasksA.First.Post
-                    dursignlminimal = Min(dursignlminimal, proj.TasksA(tt4).PlanedAt)
+                For Each succ In proj.TasksA.First.Post
+                    firstStart = Min(firstStart, proj.TasksA(succ).PlanedAt)
                 Next
 
-                proj.TasksA.First.PlanedAt = dursignlminimal
+                proj.TasksA.First.PlanedAt = firstStart
 
                 proj.TasksA(1).PlanedAt = proj.TasksA.First.PlanedAt
 
@@ -686,7 +686,7 @@ Public Class clsRegretCalc
 
                 proj.Fitness = proj.TasksA.Last.PlanedAt
             Else
-                proj.ActivtyList = list
+                proj.ActivityList = list
                 proj.Fitness = proj.TasksA.Last.PlanedAt
             End If
 
@@ -911,7 +911,7 @@ Public Class clsRegretCalc
                             For Each i In newlist
                                 Dim task As clsTask = proj.TasksA(i)
 
-                                task.SelectProbability = CalcSelectPropability(task.RegretValue2, sumPrios)
+                                task.SelectProbability = CalcSelectProbability(task.RegretValue2, sumPrios)
 
                                 checkfin = checkfinished
                                 checkfinished += task.SelectProbability
@@ -940,7 +940,7 @@ Public Class clsRegretCalc
 
                     Dim sez = workertask.EarliestStart
 
-                    tmppla = mswr.ResourceContraintCalc(projInfo, clsMakeSpanWithRes.eDirection.Right, res, sez, pktdur, workertask.Key, schI.maxres, schI.actMaxResource, schI.actPeakResource, Nothing, schI.odiagram, False)
+                    tmppla = mswr.ResourceConstraintCalc(projInfo, clsMakeSpanWithRes.eDirection.Right, res, sez, pktdur, workertask.Key, schI.maxres, schI.actMaxResource, schI.actPeakResource, Nothing, schI.odiagram, False)
                     ' This tracks the finish of the latest placed activity. At the end it is
                     ' compared with the last element's start as a consistency check.
                     MakeSpan = Max(MakeSpan, sez + tmppla + pktdur)
@@ -984,7 +984,7 @@ Public Class clsRegretCalc
                 ' With bPlan, the returned list is rebuilt with GetAL from the planned times
                 ' instead of the selection order.
                 doneList = GetAL(projInfo)
-                projInfo.ActivtyList = doneList
+                projInfo.ActivityList = doneList
             End If
             Return doneList
 
@@ -1076,7 +1076,7 @@ Public Class clsRegretCalc
     ''' <summary>
     ''' sumPrios must not be zero; the only caller checks sumPrios &gt; 0 first.
     ''' </summary>
-    Private Function CalcSelectPropability(prio As Integer, sumPrios As Integer) As Double
+    Private Function CalcSelectProbability(prio As Integer, sumPrios As Integer) As Double
         Try
             Return CDbl(prio) / CDbl(sumPrios)
         Catch ex As Exception

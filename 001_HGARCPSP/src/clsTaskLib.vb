@@ -172,7 +172,7 @@ Public Class clsTaskLib
             Dim m As New clsMakeSpanWithRes
             Dim value As Integer = m.CalcMakeSpan(al, proj, diagrams, res_hash, clsMakeSpanWithRes.eDirection.Left, False)
             proj.Fitness = value
-            proj.ActivtyList = myconst.GetAL(proj)
+            proj.ActivityList = myconst.GetAL(proj)
             proj.PlanedTimes = myconst.PlanedToString(proj)
             If myconst.check Then
                 myconst.SuccessorValidation(proj)
@@ -272,12 +272,12 @@ Public Class clsTaskLib
                 Randomize()
             End If
 
-            Dim bDetailedMessure As HashSet(Of Integer)
+            Dim cloneList As HashSet(Of Integer)
             Dim sFolder As String
 
             Dim bMesure As Boolean = False
 
-            bDetailedMessure = New HashSet(Of Integer)
+            cloneList = New HashSet(Of Integer)
 
             Dim bPrint As Boolean = False
 
@@ -289,13 +289,13 @@ Public Class clsTaskLib
             Dim objJ30Opt As New clsJ30opt
             Dim j30OptValue As Single() = Nothing
 
-            Dim duration_par As Single = 1
+            Dim pi As Single = 1
             Dim vars As Single()() = Nothing
 
 
             ' Must run before the writer is opened, since it sets sCode and popSize used in the
             ' file name. It must also run before getParameter, which needs vars.
-            Dim popSize As Integer = SetPopSize(type, sCode, duration_par, maxSched, vars)
+            Dim popSize As Integer = SetPopSize(type, sCode, pi, maxSched, vars)
 
             PrepareOutFolder(sFolder, starttime)
 
@@ -370,7 +370,7 @@ Public Class clsTaskLib
             Dim objMPM As New MpmAnalyzer
 
             'Begin: Change Graph
-            objMPM.AnaylseTasks(myconst.CloneDictionary(Of Integer, clsTask)(dictTasks), dictTasks, 0, newProj)
+            objMPM.AnalyseTasks(myconst.CloneDictionary(Of Integer, clsTask)(dictTasks), dictTasks, 0, newProj)
             ProjectLength = objMPM.ProjectLength
 
             newProj.TasksA = New List(Of clsTask)
@@ -382,14 +382,14 @@ Public Class clsTaskLib
                 item.MpmLatestStart = item.LatestStart
                 item.MpmLatestFinish = item.LatestFinish
                 Dim iCode As Integer = 0
-                Dim craired As Integer()
+                Dim demands As Integer()
 
                 ' One demand per renewable resource, in the key order of RenewableResources.
                 ' resStruc keys these by task key, and a duplicate key makes Add throw.
-                craired = New Integer(item.RenewableResources.Keys.Count - 1) {}
+                demands = New Integer(item.RenewableResources.Keys.Count - 1) {}
 
                 For Each k1 As String In item.RenewableResources.Keys
-                    craired(iCode) = CInt(item.RenewableResources.Item(k1))
+                    demands(iCode) = CInt(item.RenewableResources.Item(k1))
                     iCode += 1
                 Next
                 ' The first task is added twice, so TasksA holds one entry more than dictTasks.
@@ -397,7 +397,7 @@ Public Class clsTaskLib
                     newProj.TasksA.Add(item.Clone(False))
                 End If
 
-                resStruc.Add(item.Key, craired)
+                resStruc.Add(item.Key, demands)
 
                 newProj.TasksA.Add(item.Clone(False))
 
@@ -440,7 +440,7 @@ Public Class clsTaskLib
 
                 Dim doAdd As Boolean = True
                 If myconst.detectClones Then
-                    doAdd = myconst.IsClone(bDetailedMessure, r)
+                    doAdd = myconst.IsClone(cloneList, r)
                 End If
                 If doAdd Then
                     listNeighbours.Add(New KeyValuePair(Of Single, clsProject)(RPV, sol_nbg))
@@ -478,7 +478,7 @@ Public Class clsTaskLib
 
                     doAdd = True
                     If myconst.detectClones Then
-                        doAdd = myconst.IsClone(bDetailedMessure, left_orig)
+                        doAdd = myconst.IsClone(cloneList, left_orig)
                     End If
                     If doAdd Then
                         listNeighbours.Add(New KeyValuePair(Of Single, clsProject)(RPV, justify_right))
@@ -500,11 +500,11 @@ Public Class clsTaskLib
                     ' Type 1 rebuilds the left schedule by decoding the list returned by right
                     ' justification on a fresh clone of newProj. It does not justify the right
                     ' schedule leftward.
-                    If CInt(myconst.justifyLeftType) = 1 Then
+                    If myconst.justifyLeftType = 1 Then
                         justify_left = newProj.Clone()
                         diagramStrucA = New Dictionary(Of String, Integer()())
                         RPV = _ALtoSCH(left_orig, justify_left, diagramStrucA, resStruc)
-                        left_orig_justified = justify_left.ActivtyList
+                        left_orig_justified = justify_left.ActivityList
                     Else
                         justify_left = justify_right.Clone(False, True)
                         If myconst.justifyEx Then
@@ -520,7 +520,7 @@ Public Class clsTaskLib
                     End If
 
                     If myconst.detectClones Then
-                        doAdd = myconst.IsClone(bDetailedMessure, left_orig_justified)
+                        doAdd = myconst.IsClone(cloneList, left_orig_justified)
                     End If
                     If doAdd Then
                         listNeighbours.Add(New KeyValuePair(Of Single, clsProject)(RPV, justify_left))
@@ -560,7 +560,7 @@ Public Class clsTaskLib
 
             'Begin HGA
 
-            listNeighbours.Sort(AddressOf Compare1)
+            listNeighbours.Sort(AddressOf CompareByKey)
 
             Dim minNeighbour As KeyValuePair(Of Single, clsProject) = listNeighbours(0)
             projectOptSpan = CInt(minNeighbour.Value.Fitness)
@@ -576,12 +576,12 @@ Public Class clsTaskLib
 
             ' Without IsHga11, phase one stops at half the budget (5000 gives 2500) and phase two
             ' fills up to maxSched. With IsHga11, phase one may use the whole budget, and
-            ' duration_par is reset to 1 for both phases.
+            ' pi is reset to 1 for both phases.
             Dim inits As Integer = maxSched
             If Not myconst.IsHga11 Then
                 inits = CInt(maxSched / 2)
             Else
-                duration_par = 1
+                pi = 1
             End If
 
             If Not bAbortLimit Then
@@ -589,23 +589,23 @@ Public Class clsTaskLib
 
 
                     Dim p As New clsParentSelector
-                    Dim setNeighbours As Dictionary(Of Integer, clsProjectPair) = p.GeneratePairs(duration_par, listNeighbours, popSize)
+                    Dim setNeighbours As Dictionary(Of Integer, clsProjectPair) = p.GeneratePairs(pi, listNeighbours, popSize)
 
                     Dim peakObj As New clsPeakCrossover
 
-                    Dim dic0 As Integer = 0
-                    Dim dic1 As Integer = 0
+                    Dim countBefore As Integer = 0
+                    Dim countAfter As Integer = 0
 
                     If Not myconst.countClones Then
-                        dic0 = listNeighbours.Count
+                        countBefore = listNeighbours.Count
                     End If
 
-                    listNeighbours = peakObj.Crossover(listNeighbours, setNeighbours, 0.75, 0.9, resStruc, bDetailedMessure)
+                    listNeighbours = peakObj.Crossover(listNeighbours, setNeighbours, 0.75, 0.9, resStruc, cloneList)
 
-                    Call listNeighbours.Sort(AddressOf Compare1)
+                    Call listNeighbours.Sort(AddressOf CompareByKey)
 
                     If Not myconst.countClones Then
-                        dic1 = listNeighbours.Count
+                        countAfter = listNeighbours.Count
                     End If
 
                     Dim childsCount As Integer = listNeighbours.Count - 1
@@ -616,7 +616,7 @@ Public Class clsTaskLib
                     If myconst.countClones Then
                         totalNeighbours += setNeighbours.Count * 6
                     Else
-                        totalNeighbours += dic1 - dic0
+                        totalNeighbours += countAfter - countBefore
                     End If
 
                     Dim beta1 As Single
@@ -636,7 +636,7 @@ Public Class clsTaskLib
                             listAE.Add(New KeyValuePair(Of Single, clsProject)(item.Value.BiasedFitness, item.Value))
                         Next
 
-                        listAE.Sort(AddressOf Compare1)
+                        listAE.Sort(AddressOf CompareByKey)
 
                         ' From here on the list is ordered by biased fitness, so its first entry
                         ' need not have the lowest makespan. Later code reads First as the best
@@ -658,11 +658,11 @@ Public Class clsTaskLib
 
                         Dim delProject As KeyValuePair(Of Single, clsProject) = listNeighbours.ElementAt(rndIndex2)
 
-                        Dim c As HashSet(Of Integer) = delProject.Value.ActivtyList
+                        Dim c As HashSet(Of Integer) = delProject.Value.ActivityList
                         ' The activity list is handed to UpdateCloneList before the entry is
-                        ' removed, so the clone set in bDetailedMessure keeps following the
+                        ' removed, so the clone set in cloneList keeps following the
                         ' population.
-                        myconst.UpdateCloneList(bDetailedMessure, c)
+                        myconst.UpdateCloneList(cloneList, c)
 
                         listNeighbours.RemoveAt(rndIndex2)
                         childsCount = listNeighbours.Count - 1
@@ -686,7 +686,7 @@ Public Class clsTaskLib
             ' Phase two restarts its counter and clone set, so lists seen in phase one can be
             ' produced again here.
             countA = 0
-            bDetailedMessure = New HashSet(Of Integer)
+            cloneList = New HashSet(Of Integer)
 
             Dim listMutations As New List(Of KeyValuePair(Of Single, clsProject))
 
@@ -715,7 +715,7 @@ Public Class clsTaskLib
 
                     ' Unlike phase one, the sampler gets the current schedule's activity list as
                     ' its last argument.
-                    listNeighbours2 = regretCalc.CalcRegretBiasedRandomSampling_Hartmann(sol_nbg, 1, 1, clsRegretCalc.ePrioRule.SEZ, sol_nbg.ActivtyList)
+                    listNeighbours2 = regretCalc.CalcRegretBiasedRandomSampling_Hartmann(sol_nbg, 1, 1, clsRegretCalc.ePrioRule.SEZ, sol_nbg.ActivityList)
                     Dim RPV As Integer = _ALtoSCH(listNeighbours2, sol_nbg, diagramStrucA, resStruc)
 
                     sol_nbg.GenerationType = "NeighbourInit"
@@ -732,7 +732,7 @@ Public Class clsTaskLib
 
                     doAdd = True
                     If myconst.detectClones Then
-                        doAdd = myconst.IsClone(bDetailedMessure, listNeighbours2)
+                        doAdd = myconst.IsClone(cloneList, listNeighbours2)
                     End If
                     ' With countClones every attempt counts toward CInt(popSize / 2). Otherwise
                     ' only schedules that pass the clone check count, so heavy cloning can stretch
@@ -777,7 +777,7 @@ Public Class clsTaskLib
 
                         doAdd = True
                         If myconst.detectClones Then
-                            doAdd = myconst.IsClone(bDetailedMessure, orig)
+                            doAdd = myconst.IsClone(cloneList, orig)
                         End If
                         If doAdd Then
                             listMutations.Add(New KeyValuePair(Of Single, clsProject)(RPV, dRightCombined))
@@ -805,11 +805,11 @@ Public Class clsTaskLib
                     Try
                         Dim dLeftCombined As New clsProject
                         Dim orig_2 As New HashSet(Of Integer)
-                        If CInt(myconst.justifyLeftType) = 1 Then
+                        If myconst.justifyLeftType = 1 Then
                             dLeftCombined = newProj.Clone()
                             diagramStrucA = New Dictionary(Of String, Integer()())
                             RPV = _ALtoSCH(orig, dLeftCombined, diagramStrucA, resStruc)
-                            orig_2 = dLeftCombined.ActivtyList
+                            orig_2 = dLeftCombined.ActivityList
                         Else
                             dLeftCombined = dRightCombined.Clone(False, True)
 
@@ -833,7 +833,7 @@ Public Class clsTaskLib
 
                         doAdd = True
                         If myconst.detectClones Then
-                            doAdd = myconst.IsClone(bDetailedMessure, orig_2)
+                            doAdd = myconst.IsClone(cloneList, orig_2)
                         End If
 
                         If doAdd Then
@@ -860,7 +860,7 @@ Public Class clsTaskLib
                     opCountA += 3
                 End While
             End If
-            listMutations.Sort(AddressOf Compare1)
+            listMutations.Sort(AddressOf CompareByKey)
 
             'End neighbourhood
 
@@ -884,22 +884,22 @@ Public Class clsTaskLib
                 While totalNeighbours <= maxSched
 
                     Dim p As New clsParentSelector
-                    setNeighboursA = p.GeneratePairs(duration_par, listMutations, CInt(popSize / 2))
+                    setNeighboursA = p.GeneratePairs(pi, listMutations, CInt(popSize / 2))
 
                     Dim peakObj As New clsPeakCrossover
 
-                    Dim listA As Integer = 0
-                    Dim listB As Integer = 0
+                    Dim countBefore As Integer = 0
+                    Dim countAfter As Integer = 0
 
                     If Not myconst.countClones Then
-                        listA = listMutations.Count
+                        countBefore = listMutations.Count
                     End If
 
-                    listMutations = peakObj.Crossover(listMutations, setNeighboursA, 0.75, 0.9, resStruc, bDetailedMessure)
-                    Call listMutations.Sort(AddressOf Compare1)
+                    listMutations = peakObj.Crossover(listMutations, setNeighboursA, 0.75, 0.9, resStruc, cloneList)
+                    Call listMutations.Sort(AddressOf CompareByKey)
 
                     If Not myconst.countClones Then
-                        listB = listMutations.Count
+                        countAfter = listMutations.Count
                     End If
 
 
@@ -915,7 +915,7 @@ Public Class clsTaskLib
                     If myconst.countClones Then
                         totalNeighbours += setNeighboursA.Count * 6
                     Else
-                        totalNeighbours += listB - listA
+                        totalNeighbours += countAfter - countBefore
                     End If
 
                     Dim beta1 As Single
@@ -931,7 +931,7 @@ Public Class clsTaskLib
                             listAE.Add(New KeyValuePair(Of Single, clsProject)(item.Value.BiasedFitness, item.Value))
                         Next
 
-                        listAE.Sort(AddressOf Compare1)
+                        listAE.Sort(AddressOf CompareByKey)
 
                         listMutations = listAE
                     End If
@@ -946,8 +946,8 @@ Public Class clsTaskLib
 
                         Dim delProject As KeyValuePair(Of Single, clsProject) = listMutations.ElementAt(rndIndex2)
 
-                        Dim c As HashSet(Of Integer) = delProject.Value.ActivtyList
-                        myconst.UpdateCloneList(bDetailedMessure, c)
+                        Dim c As HashSet(Of Integer) = delProject.Value.ActivityList
+                        myconst.UpdateCloneList(cloneList, c)
 
                         listMutations.RemoveAt(rndIndex2)
                         childsCount = listMutations.Count - 1
@@ -964,14 +964,14 @@ Public Class clsTaskLib
             calcHGARandom = Now - actEndTime2
 
 
-            Dim bToEndOfDay As Boolean = True
-            Dim bNoRes As Boolean = True
+            Dim bSuccessorsValid As Boolean = True
+            Dim bResourcesValid As Boolean = True
 
             ' Diversity control leaves the list in biased-fitness order; the best makespan goes
             ' first for the checks and the result row.
             If myconst.diversityControl Then listMutations.Sort(Function(a, b) a.Value.Fitness.CompareTo(b.Value.Fitness))
-            bNoRes = myconst.ResourceValidation(listMutations.Item(0).Value)
-            bToEndOfDay = myconst.SuccessorValidation(listMutations.Item(0).Value)
+            bResourcesValid = myconst.ResourceValidation(listMutations.Item(0).Value)
+            bSuccessorsValid = myconst.SuccessorValidation(listMutations.Item(0).Value)
 
             Dim optimumUB As Integer = 0
             ' Writes the schedule and an HTML diagram only when the found makespan beats the J30
@@ -990,8 +990,8 @@ Public Class clsTaskLib
 
             ' One semicolon-separated row per instance, appended to the shared result file, so the
             ' column order must stay fixed. TimeSpan dots become commas. optimumUB appears twice,
-            ' and the empty field before bNoRes is part of the layout.
-            sMessage = sCode + ";" + k + ";" + duration_par.ToString + ";" + alpha.ToString + ";" + gamma.ToString + ";" + newProj.MPMTime.ToString + ";" + optimumUB.ToString + ";" + ProjectLength.ToString + ";" + String.Join("|", newProj.CriticalPath.ToArray) + ";" + countA.ToString + ";" + calcNeighbourhoodProc.ToString.Replace(".", ",") + ";" + calcMPM.ToString.Replace(".", ",") + ";" + calcHGARandom.ToString.Replace(".", ",") + ";" + calcHGAPeakCrossover.ToString.Replace(".", ",") + ";" + calcTime.ToString.Replace(".", ",") + ";" + CInt(listMutations.First.Value.Fitness).ToString + ";" + mutationOptSpan.ToString + ";" + projectOptSpan.ToString + ";" + CInt(listNeighbours.Last.Value.Fitness).ToString + ";" + optimumUB.ToString + ";;" + bNoRes.ToString + ";" + bToEndOfDay.ToString + ";" + myconst.PlanedToString(listMutations.First.Value).ToString()
+            ' and the empty field before bResourcesValid is part of the layout.
+            sMessage = sCode + ";" + k + ";" + pi.ToString + ";" + alpha.ToString + ";" + gamma.ToString + ";" + newProj.MPMTime.ToString + ";" + optimumUB.ToString + ";" + ProjectLength.ToString + ";" + String.Join("|", newProj.CriticalPath.ToArray) + ";" + countA.ToString + ";" + calcNeighbourhoodProc.ToString.Replace(".", ",") + ";" + calcMPM.ToString.Replace(".", ",") + ";" + calcHGARandom.ToString.Replace(".", ",") + ";" + calcHGAPeakCrossover.ToString.Replace(".", ",") + ";" + calcTime.ToString.Replace(".", ",") + ";" + CInt(listMutations.First.Value.Fitness).ToString + ";" + mutationOptSpan.ToString + ";" + projectOptSpan.ToString + ";" + CInt(listNeighbours.Last.Value.Fitness).ToString + ";" + optimumUB.ToString + ";;" + bResourcesValid.ToString + ";" + bSuccessorsValid.ToString + ";" + myconst.PlanedToString(listMutations.First.Value).ToString()
             sw.WriteLine(sMessage)
             If bMesure Then
                 Dim bWriteDia As Boolean = False
@@ -1039,9 +1039,9 @@ Public Class clsTaskLib
     ''' Sorts ascending by key, so index 0 holds the smallest makespan or biased fitness. List.Sort
     ''' is not stable, so equal keys come out in no fixed order.
     ''' </summary>
-    Private Function Compare1(a As KeyValuePair(Of Single, clsProject), b As KeyValuePair(Of Single, clsProject)) As Integer
+    Private Function CompareByKey(a As KeyValuePair(Of Single, clsProject), b As KeyValuePair(Of Single, clsProject)) As Integer
         Try
-            Compare1 = a.Key.CompareTo(b.Key)
+            CompareByKey = a.Key.CompareTo(b.Key)
         Catch ex As Exception
             Throw
         End Try
@@ -1050,7 +1050,7 @@ Public Class clsTaskLib
     ''' <summary>
     ''' Runs the J120 instance j1206_6 once. Every budget in SetPopSize has a J120 case.
     ''' </summary>
-    Public Function CalcJ30Single(maxSchedule As Integer) As Boolean
+    Public Function CalcJ120Single(maxSchedule As Integer) As Boolean
         Try
             Dim sFile As String = My.Application.Info.DirectoryPath + "\INPUT\J120.sm\j1206_6.sm"
             _Calc(sFile, Now, clsPSPLIB.eJType.Jobs120, maxSchedule)
@@ -1231,7 +1231,7 @@ Public Class clsTaskLib
 
             Dim MPM As New MpmAnalyzer
 
-            MPM.AnaylseTasks(New Dictionary(Of Integer, clsTask)(ts), ts, 0, newProj)
+            MPM.AnalyseTasks(New Dictionary(Of Integer, clsTask)(ts), ts, 0, newProj)
 
             Return True
         Catch ex As Exception

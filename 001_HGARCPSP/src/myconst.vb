@@ -17,7 +17,7 @@ Public Module myconst
     ''' <summary>
     ''' 0-left; 1-right; 2-left/right switch
     ''' </summary>
-    Public justifyLeftType As Object = 2
+    Public justifyLeftType As Integer = 2
 
     Public justifyEx As Boolean = True
 #End Region
@@ -687,7 +687,7 @@ Public Module myconst
         End Try
     End Sub
 
-    Private Function Compare1(a As KeyValuePair(Of Integer, Integer), b As KeyValuePair(Of Integer, Integer)) As Integer
+    Private Function CompareByKey(a As KeyValuePair(Of Integer, Integer), b As KeyValuePair(Of Integer, Integer)) As Integer
 
         Try
             ' Orders pairs by key only. The values are ignored, and equal keys compare as 0.
@@ -702,7 +702,7 @@ Public Module myconst
         Try
             Dim EAlist As New List(Of KeyValuePair(Of Integer, Integer))
             Dim position As Integer = 0
-            Dim neal As New HashSet(Of Integer)
+            Dim activityList As New HashSet(Of Integer)
 
             Dim i As Integer = 0
 
@@ -711,7 +711,7 @@ Public Module myconst
             ' is not written. Listed tasks get positions 1, 2, 3 and so on. This writes into proj.
             For Each at In proj.TasksA.OrderBy(Function(x) x.PlanedAt).ThenBy(Function(x) x.Key)
                 If position > 0 Then
-                    neal.Add(at.Key) 'At.Key==Aktuelle Activity Key
+                    activityList.Add(at.Key) 'At.Key==Aktuelle Activity Key
                     proj.TasksA(at.Key).Position = position
                     If diversityControl Then
                         ' Gap between the start times of this task and the previous listed task. i
@@ -734,7 +734,7 @@ Public Module myconst
                 proj.MaxDistance = sumt
             End If
 
-            Return neal
+            Return activityList
         Catch
             Throw
         End Try

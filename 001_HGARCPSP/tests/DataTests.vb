@@ -33,7 +33,7 @@ Public Class DataTests
         Dim tasks = DemoTasks()
         Dim proj As New clsProject
         Dim mpm As New MpmAnalyzer
-        mpm.AnaylseTasks(New Dictionary(Of Integer, clsTask)(tasks), tasks, 0, proj)
+        mpm.AnalyseTasks(New Dictionary(Of Integer, clsTask)(tasks), tasks, 0, proj)
 
         Assert.Equal({0, 0, 0, 0, 3, 4, 7}, tasks.Values.Select(Function(t) t.EarliestStart))
         Assert.Equal({0, 2, 2, 0, 5, 4, 7}, tasks.Values.Select(Function(t) t.LatestStart))
@@ -59,7 +59,7 @@ Public Class DataTests
         Dim tasks = struc.DataToObject(ds)
         Dim proj As New clsProject
         Dim mpm As New MpmAnalyzer
-        mpm.AnaylseTasks(New Dictionary(Of Integer, clsTask)(tasks), tasks, 0, proj)
+        mpm.AnalyseTasks(New Dictionary(Of Integer, clsTask)(tasks), tasks, 0, proj)
 
         Assert.Equal({0, 0, 0, 5, 5, 7}, tasks.Values.Select(Function(t) t.EarliestStart))
         Assert.Equal(7, mpm.ProjectLength)
@@ -130,7 +130,7 @@ Public Class DataTests
     Private Function DemoProject() As clsProject
         Dim tasks = DemoTasks()
         Dim proj As New clsProject
-        Call New MpmAnalyzer().AnaylseTasks(New Dictionary(Of Integer, clsTask)(tasks), tasks, 0, proj)
+        Call New MpmAnalyzer().AnalyseTasks(New Dictionary(Of Integer, clsTask)(tasks), tasks, 0, proj)
         For Each task In tasks.Values
             task.MpmLatestFinish = task.LatestFinish
         Next

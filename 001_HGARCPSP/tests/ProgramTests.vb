@@ -77,11 +77,11 @@ Public Class ProgramTests
     End Sub
 
     <Fact>
-    Public Sub CalcJ30Single_RunsJ1206_6Once()
+    Public Sub CalcJ120Single_RunsJ1206_6Once()
         ClearOut()
         Config_Valls_Default()
         Dim start = Now
-        Assert.True(New clsTaskLib().CalcJ30Single(1000))
+        Assert.True(New clsTaskLib().CalcJ120Single(1000))
 
         Dim folder = Directory.GetDirectories(Path.Combine(AppDir, "OUT")).Single()
         Dim row = File.ReadAllLines(Path.Combine(folder, "J120_23_messure.txt")).Single().Split(";"c)
