@@ -104,7 +104,7 @@ Public Class MpmAnalyzer
                 ' A predecessor not yet computed is analysed from its own predecessors first.
                 ' Predecessor finishes 5 and 9 give start 9.
                 If temptask.EarliestFinish = 0 AndAlso temptask.Duration > 0 Then
-                    For Each ptask As String In temptask.Predecessors
+                    For Each ptask As Integer In temptask.Predecessors
 
                         AnalyseTasks(working, ht, ptask, projInfo)
                     Next
@@ -128,7 +128,7 @@ Public Class MpmAnalyzer
                 For Each pre As Integer In task.Predecessors
                     If (pre = parent) Then
                         Dim isOk As Boolean = True
-                        For Each newpre As Long In task.Predecessors
+                        For Each newpre As Integer In task.Predecessors
                             If (newpre <> 0) Then
                                 Dim pretask As clsTask = list(newpre)
                                 ' A predecessor still in working is not yet computed, whatever

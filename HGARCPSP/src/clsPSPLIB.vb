@@ -58,7 +58,7 @@ Public Class clsPSPLIB
                                     raw.dur = CStr(0)
                                     raw.pre = ""
                                     Dim sb As New System.Text.StringBuilder
-                                    Dim toValue As Integer = CLng(at(3))
+                                    Dim toValue As Integer = CInt(at(3))
                                     ' Example: a count of 3 reads at(4) to at(6) and gives post
                                     ' "a,b,c". A count of 0 gives an empty string.
                                     For z = 4 To toValue + 3

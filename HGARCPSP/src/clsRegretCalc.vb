@@ -727,7 +727,7 @@ Public Class clsRegretCalc
 
 #End Region
 
-#Region "obsolete"
+#Region "Sampling"
     ''' <summary>
     ''' Regret-based biased random sampling: builds a precedence-feasible activity list one eligible
     ''' activity at a time. When order is given it is followed with probability a. With bPlan each
@@ -737,7 +737,6 @@ Public Class clsRegretCalc
         Try
 
             Dim chooseTask As Boolean = False
-            Dim proj As clsProject = projInfo
             Dim checkfin As Double
             If bPlan Then
                 prioType = clsRegretCalc.ePrioRule.SEZ
@@ -760,7 +759,7 @@ Public Class clsRegretCalc
             If bPlan Then schI.Init(projInfo, dia, False)
 
             ' This runs until doneList holds Count - 1 keys; key 1 is placed first as the start.
-            While doneList.Count < proj.TasksA.Count - 1
+            While doneList.Count < projInfo.TasksA.Count - 1
                 If myconst.randomType = 1 Then
                     If myconst.randInit Then Randomize()
                 End If
@@ -791,12 +790,12 @@ Public Class clsRegretCalc
                 Dim newlist As HashSet(Of Integer) = New HashSet(Of Integer)
 
                 For Each t In list
-                    Dim task = proj.TasksA(t)
+                    Dim task = projInfo.TasksA(t)
 
                     For Each succ In task.Post
                         If Not newlist.Contains(succ) And Not doneList.Contains(succ) Then
                             Dim isTrue As Boolean = True
-                            Dim succtask = proj.TasksA(succ)
+                            Dim succtask = projInfo.TasksA(succ)
 
                             For Each pre In succtask.Predecessors
                                 If Not doneList.Contains(pre) Then
@@ -844,12 +843,12 @@ Public Class clsRegretCalc
                 Else
                     Dim actCompareValue As Integer
 
-                    actCompareValue = If(myconst.rbrs_obj_min, 0, proj.MPMTime)
+                    actCompareValue = If(myconst.rbrs_obj_min, 0, projInfo.MPMTime)
                     ' This call also stores each candidate's PriorityValue, which the loop below
                     ' reads, so it must come first. With rbrs_obj_min the compare value is the
                     ' largest priority, starting from 0; otherwise it is the smallest, starting
                     ' from MPMTime.
-                    GetMinimumChildValue(newlist, proj, prioType, actCompareValue, myconst.rbrs_obj_min)
+                    GetMinimumChildValue(newlist, projInfo, prioType, actCompareValue, myconst.rbrs_obj_min)
 
                     Dim sumPrios As Integer
                     sumPrios = 0
@@ -858,7 +857,7 @@ Public Class clsRegretCalc
                     Dim earlybreaktask As clsTask = Nothing
 
                     For Each t In newlist
-                        Dim task As clsTask = proj.TasksA(t)
+                        Dim task As clsTask = projInfo.TasksA(t)
 
                         If chooseTask Then
                             If task.MPMPuffer = 0 Then
@@ -909,7 +908,7 @@ Public Class clsRegretCalc
                         ' total weight, the first is taken.
                         If newlist.Count > 1 And sumPrios > 0 Then
                             For Each i In newlist
-                                Dim task As clsTask = proj.TasksA(i)
+                                Dim task As clsTask = projInfo.TasksA(i)
 
                                 task.SelectProbability = CalcSelectProbability(task.RegretValue2, sumPrios)
 
@@ -922,7 +921,7 @@ Public Class clsRegretCalc
                                 End If
                             Next
                         Else
-                            workertask = proj.TasksA(newlist.First)
+                            workertask = projInfo.TasksA(newlist.First)
                         End If
                     Else
                         workertask = earlybreaktask
@@ -955,7 +954,7 @@ Public Class clsRegretCalc
                     Dim checkless As Boolean = True
                     Dim temp2 As HashSet(Of Integer)
 
-                    temp2 = proj.TasksA(t).Post
+                    temp2 = projInfo.TasksA(t).Post
 
                     For Each newsuc In temp2
                         If Not doneList.Contains(newsuc) Then

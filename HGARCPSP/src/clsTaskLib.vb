@@ -340,18 +340,18 @@ Public Class clsTaskLib
             ' j1001_1
             s = s.ToUpper.Replace(sCode, "")
 
-            ' The J120 file "j1206_6.sm" becomes "6_6.SM". That gives j = "6", the group passed to
-            ' getParameter, and k = "6", the instance within the group.
-            Dim separator As String() = s.Split(CChar("_"))
+            ' The J120 file "j1206_6.sm" becomes "6_6.SM". That gives group "6", passed to
+            ' getParameter, and instance "6" within the group.
+            Dim separator As String() = s.Split("_"c)
 
-            Dim j As String = separator(0)
-            Dim k As String = separator(1).Split(CChar("."))(0)
+            Dim group As String = separator(0)
+            Dim instance As String = separator(1).Split("."c)(0)
 
-            Dim i As Integer = getInstanceCount(vars)
-            Dim o As Single() = getParameter(vars, i, CInt(j))
+            Dim instanceCount As Integer = getInstanceCount(vars)
+            Dim parameters As Single() = getParameter(vars, instanceCount, CInt(group))
 
-            Dim alpha As Single = o(0)
-            Dim gamma As Single = o(2)
+            Dim alpha As Single = parameters(0)
+            Dim gamma As Single = parameters(2)
 
             Dim optcounter As Integer = 0
 
@@ -359,7 +359,7 @@ Public Class clsTaskLib
                 ' Linear search of the J30 table by group and instance. It has no upper limit, so
                 ' every J30 instance must be in the table. Column 2 of the matching row is later
                 ' used as optimumUB.
-                While Not (objJ30Opt.j30opt(optcounter)(0) = CInt(j) And objJ30Opt.j30opt(optcounter)(1) = CInt(k))
+                While Not (objJ30Opt.j30opt(optcounter)(0) = CInt(group) And objJ30Opt.j30opt(optcounter)(1) = CInt(instance))
                     optcounter += 1
                 End While
 
@@ -389,7 +389,7 @@ Public Class clsTaskLib
                 demands = New Integer(item.RenewableResources.Keys.Count - 1) {}
 
                 For Each k1 As String In item.RenewableResources.Keys
-                    demands(iCode) = CInt(item.RenewableResources.Item(k1))
+                    demands(iCode) = item.RenewableResources(k1)
                     iCode += 1
                 Next
                 ' The first task is added twice, so TasksA holds one entry more than dictTasks.
@@ -991,7 +991,7 @@ Public Class clsTaskLib
             ' One semicolon-separated row per instance, appended to the shared result file, so the
             ' column order must stay fixed. TimeSpan dots become commas. optimumUB appears twice,
             ' and the empty field before bResourcesValid is part of the layout.
-            sMessage = sCode + ";" + k + ";" + pi.ToString + ";" + alpha.ToString + ";" + gamma.ToString + ";" + newProj.MPMTime.ToString + ";" + optimumUB.ToString + ";" + ProjectLength.ToString + ";" + String.Join("|", newProj.CriticalPath.ToArray) + ";" + countA.ToString + ";" + calcNeighbourhoodProc.ToString.Replace(".", ",") + ";" + calcMPM.ToString.Replace(".", ",") + ";" + calcHGARandom.ToString.Replace(".", ",") + ";" + calcHGAPeakCrossover.ToString.Replace(".", ",") + ";" + calcTime.ToString.Replace(".", ",") + ";" + CInt(listMutations.First.Value.Fitness).ToString + ";" + mutationOptSpan.ToString + ";" + projectOptSpan.ToString + ";" + CInt(listNeighbours.Last.Value.Fitness).ToString + ";" + optimumUB.ToString + ";;" + bResourcesValid.ToString + ";" + bSuccessorsValid.ToString + ";" + myconst.PlanedToString(listMutations.First.Value).ToString()
+            sMessage = sCode + ";" + instance + ";" + pi.ToString + ";" + alpha.ToString + ";" + gamma.ToString + ";" + newProj.MPMTime.ToString + ";" + optimumUB.ToString + ";" + ProjectLength.ToString + ";" + String.Join("|", newProj.CriticalPath.ToArray) + ";" + countA.ToString + ";" + calcNeighbourhoodProc.ToString.Replace(".", ",") + ";" + calcMPM.ToString.Replace(".", ",") + ";" + calcHGARandom.ToString.Replace(".", ",") + ";" + calcHGAPeakCrossover.ToString.Replace(".", ",") + ";" + calcTime.ToString.Replace(".", ",") + ";" + CInt(listMutations.First.Value.Fitness).ToString + ";" + mutationOptSpan.ToString + ";" + projectOptSpan.ToString + ";" + CInt(listNeighbours.Last.Value.Fitness).ToString + ";" + optimumUB.ToString + ";;" + bResourcesValid.ToString + ";" + bSuccessorsValid.ToString + ";" + myconst.PlanedToString(listMutations.First.Value).ToString()
             sw.WriteLine(sMessage)
             If bMesure Then
                 Dim bWriteDia As Boolean = False
