@@ -195,7 +195,7 @@ Public Class clsPeakCrossover
             Dim children As HashSet(Of clsProjectPair) = New HashSet(Of clsProjectPair)
             Dim father As clsProject = pair.father.Clone(True, False)
             Dim mother As clsProject = pair.mother.Clone(True, False)
-            Dim calcer As clsRegretCalc = New clsRegretCalc
+            Dim regretCalc As clsRegretCalc = New clsRegretCalc
             For Each x As eChild In {eChild.Son, eChild.daughter}
                 Dim lst As HashSet(Of Integer) = New HashSet(Of Integer)
 
@@ -390,10 +390,10 @@ Public Class clsPeakCrossover
                     Dim RightLst As HashSet(Of Integer)
                     If justifyEx Then
                         RightCloned.GenerationType += "_RightJustifiedEx"
-                        RightLst = calcer.Justify_Valls_byEx(RightCloned, clsRegretCalc.eJustifyDirection.Right, New Dictionary(Of String, Integer()()), res_hash)
+                        RightLst = regretCalc.Justify_Valls_byEx(RightCloned, clsRegretCalc.eJustifyDirection.Right, New Dictionary(Of String, Integer()()), res_hash)
                     Else
                         RightCloned.GenerationType += "_RightJustified"
-                        RightLst = calcer.Justify_Valls(RightCloned, clsRegretCalc.eJustifyDirection.Right, New Dictionary(Of String, Integer()()), res_hash)
+                        RightLst = regretCalc.Justify_Valls(RightCloned, clsRegretCalc.eJustifyDirection.Right, New Dictionary(Of String, Integer()()), res_hash)
                     End If
 
                     Dim LeftCloned As clsProject
@@ -409,10 +409,10 @@ Public Class clsPeakCrossover
                         Dim LstLeftAL As HashSet(Of Integer)
                         If justifyEx Then
                             LeftCloned.GenerationType += "_LeftJustifiedEx"
-                            LstLeftAL = calcer.Justify_Valls_byEx(LeftCloned, clsRegretCalc.eJustifyDirection.Left, New Dictionary(Of String, Integer()()), res_hash)
+                            LstLeftAL = regretCalc.Justify_Valls_byEx(LeftCloned, clsRegretCalc.eJustifyDirection.Left, New Dictionary(Of String, Integer()()), res_hash)
                         Else
                             LeftCloned.GenerationType += "_LeftJustified"
-                            LstLeftAL = calcer.Justify_Valls(LeftCloned, clsRegretCalc.eJustifyDirection.Left, New Dictionary(Of String, Integer()()), res_hash)
+                            LstLeftAL = regretCalc.Justify_Valls(LeftCloned, clsRegretCalc.eJustifyDirection.Left, New Dictionary(Of String, Integer()()), res_hash)
                         End If
                         mk = LeftCloned.TasksA.Last.PlanedAt
                     End If

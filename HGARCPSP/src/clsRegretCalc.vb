@@ -218,9 +218,9 @@ Public Class clsRegretCalc
             Dim ges As Integer
             ges = proj.TasksA.Count - 1
 
-            Dim pro1 As New clsScheduleInfos(proj)
+            Dim scheduleInfos As New clsScheduleInfos(proj)
             diagrams = New Dictionary(Of String, Integer()())
-            pro1.Init(proj, diagrams, True)
+            scheduleInfos.Init(proj, diagrams, True)
 
             listprio = New List(Of KeyValuePair(Of Integer, Integer))
 
@@ -273,15 +273,15 @@ Public Class clsRegretCalc
 
                 ' The task's load at its current slot is removed before searching, so the task
                 ' does not block its own new position.
-                DePlanResource(tmptask.PlanedAt, res, tmpdur, j, pro1.actMaxResource, pro1.actPeakResource, pro1.odiagram, justify)
+                DePlanResource(tmptask.PlanedAt, res, tmpdur, j, scheduleInfos.actMaxResource, scheduleInfos.actPeakResource, scheduleInfos.odiagram, justify)
 
                 Dim test As Integer
-                test = PossibleResourceConstraintCalc(justify, res, send, tmpdur, j, pro1.maxres, pro1.actMaxResource, pro1.actPeakResource, pro1.odiagram)
+                test = PossibleResourceConstraintCalc(justify, res, send, tmpdur, j, scheduleInfos.maxres, scheduleInfos.actMaxResource, scheduleInfos.actPeakResource, scheduleInfos.odiagram)
                 ' For Right the search returns the finish, so the duration is subtracted to get
                 ' the start.
                 proj.TasksA(j).PlanedAt = test - If(justify = eJustifyDirection.Right, tmpdur, 0)
 
-                PlanResource(proj.TasksA(j).PlanedAt, res, tmpdur, j, pro1.actMaxResource, pro1.actPeakResource, pro1.odiagram, justify)
+                PlanResource(proj.TasksA(j).PlanedAt, res, tmpdur, j, scheduleInfos.actMaxResource, scheduleInfos.actPeakResource, scheduleInfos.odiagram, justify)
             Next
 
             If justify = eJustifyDirection.Right Then
@@ -303,14 +303,14 @@ Public Class clsRegretCalc
                         ' Each load profile moves left by the same dachmin periods, so index 0
                         ' matches the new time 0. Example: with dachmin 5, the load at period 5
                         ' moves to 0.
-                        Array.Copy(pro1.actPeakResource(g), dachmin, pro1.actPeakResource(g), 0, dachmax)
+                        Array.Copy(scheduleInfos.actPeakResource(g), dachmin, scheduleInfos.actPeakResource(g), 0, dachmax)
                     Next
                 End If
             End If
 
             ' Makespan is taken as the start of the last element.
             proj.Fitness = proj.TasksA.Last.PlanedAt
-            proj.PeakResource = pro1.actPeakResource
+            proj.PeakResource = scheduleInfos.actPeakResource
             proj.ActivityList = GetAL(proj)
 
             If myconst.check Then
@@ -336,9 +336,9 @@ Public Class clsRegretCalc
             Dim ges As Integer
             ges = proj.TasksA.Count - 1
 
-            Dim pro1 As New clsScheduleInfos(proj)
+            Dim scheduleInfos As New clsScheduleInfos(proj)
             diagrams = New Dictionary(Of String, Integer()())
-            pro1.Init(proj, diagrams, False)
+            scheduleInfos.Init(proj, diagrams, False)
 
             listprio = New List(Of KeyValuePair(Of Integer, Integer))
 
@@ -383,10 +383,10 @@ Public Class clsRegretCalc
 
                 ' There is no DePlanResource call here, unlike Justify_Valls_byEx_1, so a task's
                 ' earlier slot is never subtracted before its new position is searched.
-                test = PossibleResourceConstraintCalc(justify, res, send, tmpdur, j, pro1.maxres, pro1.actMaxResource, pro1.actPeakResource, pro1.odiagram)
+                test = PossibleResourceConstraintCalc(justify, res, send, tmpdur, j, scheduleInfos.maxres, scheduleInfos.actMaxResource, scheduleInfos.actPeakResource, scheduleInfos.odiagram)
                 proj.TasksA(j).PlanedAt = test - If(justify = eJustifyDirection.Right, tmpdur, 0)
 
-                PlanResource(proj.TasksA(j).PlanedAt, res, tmpdur, j, pro1.actMaxResource, pro1.actPeakResource, pro1.odiagram, justify)
+                PlanResource(proj.TasksA(j).PlanedAt, res, tmpdur, j, scheduleInfos.actMaxResource, scheduleInfos.actPeakResource, scheduleInfos.odiagram, justify)
             Next
 
             If justify = eJustifyDirection.Right Then
@@ -403,14 +403,14 @@ Public Class clsRegretCalc
                     Next
 
                     For g = 0 To proj.RenewableResources.Count - 1
-                        Array.Copy(pro1.actPeakResource(g), dachmin, pro1.actPeakResource(g), 0, dachmax)
+                        Array.Copy(scheduleInfos.actPeakResource(g), dachmin, scheduleInfos.actPeakResource(g), 0, dachmax)
                     Next
                 End If
             End If
 
             proj.Fitness = proj.TasksA.Last.PlanedAt
 
-            proj.PeakResource = pro1.actPeakResource
+            proj.PeakResource = scheduleInfos.actPeakResource
             proj.ActivityList = GetAL(proj)
 
             If myconst.check Then
@@ -434,9 +434,9 @@ Public Class clsRegretCalc
             Dim i As Integer
             Dim maxmaxres As Integer()
 
-            Dim ProjInfo As New clsScheduleInfos(proj)
+            Dim scheduleInfos As New clsScheduleInfos(proj)
             diagrams = New Dictionary(Of String, Integer()())
-            ProjInfo.Init(proj, diagrams, False)
+            scheduleInfos.Init(proj, diagrams, False)
 
             list = New HashSet(Of Integer)
 
@@ -567,7 +567,7 @@ Public Class clsRegretCalc
 
                     End Select
 
-                    maxsezmax = PossibleResourceConstraintCalc(justify, PriorMaxRes, maxsendmax, PriorMaxDur, PriorMaxTask.Key, ProjInfo.maxres, ProjInfo.actMaxResource, ProjInfo.actPeakResource, ProjInfo.odiagram)
+                    maxsezmax = PossibleResourceConstraintCalc(justify, PriorMaxRes, maxsendmax, PriorMaxDur, PriorMaxTask.Key, scheduleInfos.maxres, scheduleInfos.actMaxResource, scheduleInfos.actPeakResource, scheduleInfos.odiagram)
 
                     ' Left keeps the smallest feasible start and Right the largest feasible
                     ' finish. Because the comparison is strict, a Left start of 1000 or more is
@@ -618,7 +618,7 @@ Public Class clsRegretCalc
                 ' the step fails with an exception.
                 If maxmaxnode > 1 Then
                     ' For Right maxmaxsez is the finish, so the load is booked from the start.
-                    PlanResource(maxmaxsez - If(justify = eJustifyDirection.Right, maxmaxdur, 0), maxmaxres, maxmaxdur, maxmaxnode, ProjInfo.actMaxResource, ProjInfo.actPeakResource, ProjInfo.odiagram, justify)
+                    PlanResource(maxmaxsez - If(justify = eJustifyDirection.Right, maxmaxdur, 0), maxmaxres, maxmaxdur, maxmaxnode, scheduleInfos.actMaxResource, scheduleInfos.actPeakResource, scheduleInfos.odiagram, justify)
                     list.Add(maxmaxnode)
                     proj.TasksA(maxmaxnode).PlanedAt = maxmaxsez - If(justify = eJustifyDirection.Right, maxmaxdur, 0)
                     readyList.Remove(maxmaxnode)
@@ -649,7 +649,7 @@ Public Class clsRegretCalc
 
             End While
 
-            proj.Diagramm = ProjInfo.odiagram
+            proj.Diagramm = scheduleInfos.odiagram
 
             If justify = eJustifyDirection.Right Then
                 proj.ActivityList = New HashSet(Of Integer)
@@ -752,11 +752,11 @@ Public Class clsRegretCalc
             list.Add(1)
             doneList.Add(1)
             Dim MakeSpan As Integer
-            Dim schI As New clsScheduleInfos(projInfo)
+            Dim scheduleInfos As New clsScheduleInfos(projInfo)
             Dim dia As New Dictionary(Of String, Integer()())
-            Dim mswr As New clsMakeSpanWithRes
+            Dim makeSpanCalc As New clsMakeSpanWithRes
 
-            If bPlan Then schI.Init(projInfo, dia, False)
+            If bPlan Then scheduleInfos.Init(projInfo, dia, False)
 
             ' This runs until doneList holds Count - 1 keys; key 1 is placed first as the start.
             While doneList.Count < projInfo.TasksA.Count - 1
@@ -939,7 +939,7 @@ Public Class clsRegretCalc
 
                     Dim sez = workertask.EarliestStart
 
-                    tmppla = mswr.ResourceConstraintCalc(projInfo, clsMakeSpanWithRes.eDirection.Right, res, sez, pktdur, workertask.Key, schI.maxres, schI.actMaxResource, schI.actPeakResource, Nothing, schI.odiagram, False)
+                    tmppla = makeSpanCalc.ResourceConstraintCalc(projInfo, clsMakeSpanWithRes.eDirection.Right, res, sez, pktdur, workertask.Key, scheduleInfos.maxres, scheduleInfos.actMaxResource, scheduleInfos.actPeakResource, Nothing, scheduleInfos.odiagram, False)
                     ' This tracks the finish of the latest placed activity. At the end it is
                     ' compared with the last element's start as a consistency check.
                     MakeSpan = Max(MakeSpan, sez + tmppla + pktdur)
@@ -970,8 +970,8 @@ Public Class clsRegretCalc
             End While
 
             If bPlan Then
-                projInfo.PeakResource = schI.actPeakResource
-                projInfo.Diagramm = schI.odiagram
+                projInfo.PeakResource = scheduleInfos.actPeakResource
+                projInfo.Diagramm = scheduleInfos.odiagram
                 projInfo.Fitness = projInfo.TasksA.Last.PlanedAt
                 If projInfo.Fitness <> MakeSpan Then Throw New Exception("Error Calc Makespan Hartmann")
                 If myconst.check Then
